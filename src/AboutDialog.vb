@@ -15,6 +15,16 @@ Public NotInheritable Class AboutDialog
 
     End Sub
 
+    ' アセンブリ情報を表示する
+    Private Sub AboutDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Text = VersionInfo.ProductName & " のバージョン情報"
+        Me.ProductNameLabel.Text = VersionInfo.ProductName
+        Me.VersionLabel.Text = "バージョン " & VersionInfo.ProductVersion
+        Me.CopyrightLabel.Text = VersionInfo.LegalCopyright
+        Me.CompanyLabel.Text = VersionInfo.CompanyName
+        Me.DescriptionBox.Text = VersionInfo.Comments
+    End Sub
+
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         Me.Close()
     End Sub

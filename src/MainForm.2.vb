@@ -188,6 +188,40 @@ Partial Public Class MainForm
         Me.Opacity = 100
         ShowInTaskbar = True
     End Sub
+    ''' <summary>
+    ''' Wakes an earlier copy and exits, or else sets the paths beside the program, loads the INI
+    ''' settings and the default key assignments, fills the key lists and installs the keyboard
+    ''' hook.
+    ''' </summary>
+    Private Sub InitializeMainForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        InitializeSingleInstance()
+        Dim baseName As String = Path.Combine(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName)
+        _fifthText = baseName & ".ini"
+        _defaultSettingsPath = baseName & ".xml"
+        _exportDirectory = Path.Combine(My.Application.Info.DirectoryPath, "Backup")
+
+        LoadSettings(_fifthText)
+        SetTreeChecked(_isWaiting)
+        SetDetailsChecked(_isCapturing)
+        SetHotkeyChecked(_isDirty)
+        SetIconChecked(_isClosing)
+        UpdateOperationModeChecks()
+
+        For Each combo As ComboBox In New ComboBox() {ComboBox01, ComboBox02, ComboBox04, ComboBox05}
+            combo.Items.AddRange(AppUtilities.KeyTable.Names.ToArray())
+            combo.SelectedIndex = 0
+        Next
+        ComboBox03.Items.AddRange(AppUtilities.MouseTable.Names.ToArray())
+        ComboBox03.SelectedIndex = 0
+        RadioButton02.Checked = True
+        LoadSettings(_defaultSettingsPath, False)
+        RefreshStorage()
+
+        ApplyFontToControls(Me)
+        ' シングルクリックはダブルクリックの時間だけ待ってから処理する
+        BlinkTimer.Interval = SystemInformation.DoubleClickTime
+        _keyboardHookHandle = NativeMethods.SetWindowsHookEx(13, _keyboardHookDelegate, NativeMethods.GetModuleHandle(Process.GetCurrentProcess().MainModule.ModuleName), 0)
+    End Sub
     Private Sub LayoutControls(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         NavigationTree.Top = 0
         NavigationTree.Left = 0
@@ -211,7 +245,7 @@ Partial Public Class MainForm
         If _hasUnsavedChanges Then
             Dim ans As String = SaveSettingsFile()
             If ans <> "" Then
-                DialogHelper.ShowMessageBox(Me, ans & vbCrLf & vbCrLf &
+                DialogHelper.ShowMessage(Me, ans & vbCrLf & vbCrLf &
                                    "保存せずアプリケーションを終了します。", AppUtilities.AppInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         End If
@@ -249,7 +283,7 @@ Partial Public Class MainForm
     ''' A single click starts BlinkTimer. A double click that follows stops the timer before it
     ''' fires, so the single-click action runs only when no double click comes after it.
     ''' </summary>
-    Private Sub OnTrayMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles arz.MouseClick
+    Private Sub OnTrayMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TrayIcon.MouseClick
         If e.Button = MouseButtons.Left Then
             BlinkTimer.Enabled = True
         Else
@@ -257,7 +291,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub OnTrayMouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles arz.MouseDoubleClick
+    Private Sub OnTrayMouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TrayIcon.MouseDoubleClick
         If e.Button = MouseButtons.Left Then
             BlinkTimer.Enabled = False
             Me.Visible = Not Me.Visible

@@ -102,12 +102,12 @@ Partial Public Class MainForm
                 Return True
 
             Else
-                DialogHelper.ShowMessageBox(Me, ex1.Message, AppUtilities.AssemblyInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                DialogHelper.ShowMessage(Me, ex1.Message, AppUtilities.AppInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
 
         Catch ex2 As XmlException
-            DialogHelper.ShowMessageBox(Me, "ファイルのデータ形式が不正です。" & vbCrLf & vbCrLf & ex2.Message, AppUtilities.AssemblyInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            DialogHelper.ShowMessage(Me, "ファイルのデータ形式が不正です。" & vbCrLf & vbCrLf & ex2.Message, AppUtilities.AppInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
 
         End Try
@@ -169,12 +169,12 @@ Partial Public Class MainForm
                         ' not read.
                         If smk.Key > 0 And smk.Modifiers >= 0 Then
 
-                            ReDim Preserve work(apCnt).Shortcuts(nextApp)
-                            work(apCnt).Shortcuts(nextApp).Key = smk.Key
-                            work(apCnt).Shortcuts(nextApp).Modifiers = smk.Modifiers
-                            work(apCnt).Shortcuts(nextApp).Repeat = smk.Repeat
-                            work(apCnt).Shortcuts(nextApp).CapsLock = smk.CapsLock
-                            work(apCnt).Shortcuts(nextApp).NumLock = smk.NumLock
+                            ReDim Preserve work(apCnt).ShortcutKeys(nextApp)
+                            work(apCnt).ShortcutKeys(nextApp).KeyCode = smk.Key
+                            work(apCnt).ShortcutKeys(nextApp).Modifiers = smk.Modifiers
+                            work(apCnt).ShortcutKeys(nextApp).Repeat = smk.Repeat
+                            work(apCnt).ShortcutKeys(nextApp).CapsLock = smk.CapsLock
+                            work(apCnt).ShortcutKeys(nextApp).NumLock = smk.NumLock
 
                             ' Macro numbering restarts at 0 for each shortcut, e.g. the first step
                             ' of the second shortcut is SCK1_KeyMacro0_Mode.
@@ -194,14 +194,14 @@ Partial Public Class MainForm
                                             mac.Wait = ReadXmlInteger(xmlMacro, "SCK" & nextApp.ToString & "_KeyMacro" & kmac.ToString & "_Wait", 0)
                                             If mac.Key > 0 And mac.Modifiers >= 0 And mac.Wait >= 0 Then
 
-                                                ReDim Preserve work(apCnt).Shortcuts(nextApp).Macros(kmac)
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).Shortcut = mac.Mode
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).Key = mac.Key
+                                                ReDim Preserve work(apCnt).ShortcutKeys(nextApp).Steps(kmac)
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Shortcut = mac.Mode
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Key = mac.Key
                                                 ' For key steps the modifiers are kept in
                                                 ' RepeatCount and the wait in Sequence. Code reading
                                                 ' Macros must use the same fields.
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).RepeatCount = mac.Modifiers
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).Sequence = mac.Wait
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).RepeatCount = mac.Modifiers
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Sequence = mac.Wait
 
                                             Else
                                                 Exit For
@@ -212,11 +212,11 @@ Partial Public Class MainForm
                                             mac.Y = ReadXmlInteger(xmlMacro, "SCK" & nextApp.ToString & "_KeyMacro" & kmac.ToString & "_Y", 0)
                                             If mac.X >= 0 And mac.Y >= 0 Then
 
-                                                ReDim Preserve work(apCnt).Shortcuts(nextApp).Macros(kmac)
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).Shortcut = mac.Mode
+                                                ReDim Preserve work(apCnt).ShortcutKeys(nextApp).Steps(kmac)
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Shortcut = mac.Mode
                                                 ' X and Y are kept in Timestamp and Flags.
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).Timestamp = mac.X
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).Flags = mac.Y
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Timestamp = mac.X
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Flags = mac.Y
 
                                             Else
                                                 Exit For
@@ -232,10 +232,10 @@ Partial Public Class MainForm
                                                     mac.Wait = ReadXmlInteger(xmlMacro, "SCK" & nextApp.ToString & "_KeyMacro" & kmac.ToString & "_Wait", 0)
                                                     If mac.MouseAction > 0 And mac.Wait >= 0 Then
 
-                                                        ReDim Preserve work(apCnt).Shortcuts(nextApp).Macros(kmac)
-                                                        work(apCnt).Shortcuts(nextApp).Macros(kmac).Shortcut = mac.Mode
-                                                        work(apCnt).Shortcuts(nextApp).Macros(kmac).Context = mac.MouseAction
-                                                        work(apCnt).Shortcuts(nextApp).Macros(kmac).Sequence = mac.Wait
+                                                        ReDim Preserve work(apCnt).ShortcutKeys(nextApp).Steps(kmac)
+                                                        work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Shortcut = mac.Mode
+                                                        work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Context = mac.MouseAction
+                                                        work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Sequence = mac.Wait
 
                                                     Else
                                                         Exit For
@@ -247,11 +247,11 @@ Partial Public Class MainForm
                                                     mac.MouseWheel = ReadXmlInteger(xmlMacro, "SCK" & nextApp.ToString & "_KeyMacro" & kmac.ToString & "_MouseWheel", 1)
                                                     If mac.MouseAction > 0 And mac.MouseWheel >= 0 Then
 
-                                                        ReDim Preserve work(apCnt).Shortcuts(nextApp).Macros(kmac)
-                                                        work(apCnt).Shortcuts(nextApp).Macros(kmac).Shortcut = mac.Mode
-                                                        work(apCnt).Shortcuts(nextApp).Macros(kmac).Context = mac.MouseAction
+                                                        ReDim Preserve work(apCnt).ShortcutKeys(nextApp).Steps(kmac)
+                                                        work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Shortcut = mac.Mode
+                                                        work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Context = mac.MouseAction
                                                         ' The wheel amount is kept in ScanCode.
-                                                        work(apCnt).Shortcuts(nextApp).Macros(kmac).ScanCode = mac.MouseWheel
+                                                        work(apCnt).ShortcutKeys(nextApp).Steps(kmac).ScanCode = mac.MouseWheel
 
                                                     Else
                                                         Exit For
@@ -263,9 +263,9 @@ Partial Public Class MainForm
                                             mac.Wait = ReadXmlInteger(xmlMacro, "SCK" & nextApp.ToString & "_KeyMacro" & kmac.ToString & "_Wait", 0)
                                             If mac.Wait >= 0 Then
 
-                                                ReDim Preserve work(apCnt).Shortcuts(nextApp).Macros(kmac)
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).Shortcut = mac.Mode
-                                                work(apCnt).Shortcuts(nextApp).Macros(kmac).Sequence = mac.Wait
+                                                ReDim Preserve work(apCnt).ShortcutKeys(nextApp).Steps(kmac)
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Shortcut = mac.Mode
+                                                work(apCnt).ShortcutKeys(nextApp).Steps(kmac).Sequence = mac.Wait
 
                                             Else
                                                 Exit For
@@ -317,8 +317,8 @@ Partial Public Class MainForm
                         If key.PhysicalKey > 0 And key.LogicalKey > 0 Then
 
                             ReDim Preserve work(apCnt).ReplaceKeys(nextApp)
-                            work(apCnt).ReplaceKeys(nextApp).PhysicalKey = key.PhysicalKey
-                            work(apCnt).ReplaceKeys(nextApp).LogicalKey = key.LogicalKey
+                            work(apCnt).ReplaceKeys(nextApp).SourceKey = key.PhysicalKey
+                            work(apCnt).ReplaceKeys(nextApp).TargetKey = key.LogicalKey
                             work(apCnt).ReplaceKeys(nextApp).Modifiers = key.Modifiers
                             work(apCnt).ReplaceKeys(nextApp).Repeat = key.Repeat
                             work(apCnt).ReplaceKeys(nextApp).CapsLock = key.CapsLock
@@ -383,11 +383,11 @@ Partial Public Class MainForm
         Catch ex1 As IO.IOException
             ' Unlike LoadSettings, a missing file is reported as an error here rather than
             ' replaced by a default.
-            DialogHelper.ShowMessageBox(Me, ex1.Message, AppUtilities.AssemblyInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            DialogHelper.ShowMessage(Me, ex1.Message, AppUtilities.AppInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
 
         Catch ex2 As XmlException
-            DialogHelper.ShowMessageBox(Me, "ファイルのデータ形式が不正です。" & vbCrLf & vbCrLf & ex2.Message, AppUtilities.AssemblyInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            DialogHelper.ShowMessage(Me, "ファイルのデータ形式が不正です。" & vbCrLf & vbCrLf & ex2.Message, AppUtilities.AppInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
 
         End Try
@@ -403,10 +403,10 @@ Partial Public Class MainForm
         ' Starting scnt at the current length appends after the existing shortcuts instead of
         ' overwriting them. With 3 shortcuts already present, the file's SCK0 becomes
         ' Shortcuts(3).
-        If IsNothing(Applications(look2).Shortcuts) Then
+        If IsNothing(Applications(look2).ShortcutKeys) Then
             scnt = 0
         Else
-            scnt = Applications(look2).Shortcuts.Length
+            scnt = Applications(look2).ShortcutKeys.Length
         End If
         If Not IsNothing(xmlApp.Item("ShortcutKey")) Then
 
@@ -425,12 +425,12 @@ Partial Public Class MainForm
 
                     ' Entries go straight into Applications as they are read. When the loop stops
                     ' at an invalid entry, the ones before it stay added.
-                    ReDim Preserve Applications(look2).Shortcuts(scnt)
-                    Applications(look2).Shortcuts(scnt).Key = smk.Key
-                    Applications(look2).Shortcuts(scnt).Modifiers = smk.Modifiers
-                    Applications(look2).Shortcuts(scnt).Repeat = smk.Repeat
-                    Applications(look2).Shortcuts(scnt).CapsLock = smk.CapsLock
-                    Applications(look2).Shortcuts(scnt).NumLock = smk.NumLock
+                    ReDim Preserve Applications(look2).ShortcutKeys(scnt)
+                    Applications(look2).ShortcutKeys(scnt).KeyCode = smk.Key
+                    Applications(look2).ShortcutKeys(scnt).Modifiers = smk.Modifiers
+                    Applications(look2).ShortcutKeys(scnt).Repeat = smk.Repeat
+                    Applications(look2).ShortcutKeys(scnt).CapsLock = smk.CapsLock
+                    Applications(look2).ShortcutKeys(scnt).NumLock = smk.NumLock
 
                     kmac = 0
                     If Not IsNothing(xmlKey.Item("KeyMacro")) Then
@@ -445,11 +445,11 @@ Partial Public Class MainForm
                                     mac.Wait = ReadXmlInteger(xmlMacro, "SCK" & wot.ToString & "_KeyMacro" & kmac.ToString & "_Wait", 0)
                                     If mac.Key > 0 And mac.Modifiers >= 0 And mac.Wait >= 0 Then
 
-                                        ReDim Preserve Applications(look2).Shortcuts(scnt).Macros(kmac)
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).Shortcut = mac.Mode
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).Key = mac.Key
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).RepeatCount = mac.Modifiers
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).Sequence = mac.Wait
+                                        ReDim Preserve Applications(look2).ShortcutKeys(scnt).Steps(kmac)
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).Shortcut = mac.Mode
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).Key = mac.Key
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).RepeatCount = mac.Modifiers
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).Sequence = mac.Wait
 
                                     Else
                                         Exit For
@@ -460,10 +460,10 @@ Partial Public Class MainForm
                                     mac.Y = ReadXmlInteger(xmlMacro, "SCK" & wot.ToString & "_KeyMacro" & kmac.ToString & "_Y", 0)
                                     If mac.X >= 0 And mac.Y >= 0 Then
 
-                                        ReDim Preserve Applications(look2).Shortcuts(scnt).Macros(kmac)
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).Shortcut = mac.Mode
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).Timestamp = mac.X
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).Flags = mac.Y
+                                        ReDim Preserve Applications(look2).ShortcutKeys(scnt).Steps(kmac)
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).Shortcut = mac.Mode
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).Timestamp = mac.X
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).Flags = mac.Y
 
                                     Else
                                         Exit For
@@ -476,10 +476,10 @@ Partial Public Class MainForm
                                             mac.Wait = ReadXmlInteger(xmlMacro, "SCK" & wot.ToString & "_KeyMacro" & kmac.ToString & "_Wait", 0)
                                             If mac.MouseAction > 0 And mac.Wait >= 0 Then
 
-                                                ReDim Preserve Applications(look2).Shortcuts(scnt).Macros(kmac)
-                                                Applications(look2).Shortcuts(scnt).Macros(kmac).Shortcut = mac.Mode
-                                                Applications(look2).Shortcuts(scnt).Macros(kmac).Context = mac.MouseAction
-                                                Applications(look2).Shortcuts(scnt).Macros(kmac).Sequence = mac.Wait
+                                                ReDim Preserve Applications(look2).ShortcutKeys(scnt).Steps(kmac)
+                                                Applications(look2).ShortcutKeys(scnt).Steps(kmac).Shortcut = mac.Mode
+                                                Applications(look2).ShortcutKeys(scnt).Steps(kmac).Context = mac.MouseAction
+                                                Applications(look2).ShortcutKeys(scnt).Steps(kmac).Sequence = mac.Wait
 
                                             Else
                                                 Exit For
@@ -489,10 +489,10 @@ Partial Public Class MainForm
                                             mac.MouseWheel = ReadXmlInteger(xmlMacro, "SCK" & wot.ToString & "_KeyMacro" & kmac.ToString & "_MouseWheel", 1)
                                             If mac.MouseAction > 0 And mac.MouseWheel >= 0 Then
 
-                                                ReDim Preserve Applications(look2).Shortcuts(scnt).Macros(kmac)
-                                                Applications(look2).Shortcuts(scnt).Macros(kmac).Shortcut = mac.Mode
-                                                Applications(look2).Shortcuts(scnt).Macros(kmac).Context = mac.MouseAction
-                                                Applications(look2).Shortcuts(scnt).Macros(kmac).ScanCode = mac.MouseWheel
+                                                ReDim Preserve Applications(look2).ShortcutKeys(scnt).Steps(kmac)
+                                                Applications(look2).ShortcutKeys(scnt).Steps(kmac).Shortcut = mac.Mode
+                                                Applications(look2).ShortcutKeys(scnt).Steps(kmac).Context = mac.MouseAction
+                                                Applications(look2).ShortcutKeys(scnt).Steps(kmac).ScanCode = mac.MouseWheel
 
                                             Else
                                                 Exit For
@@ -503,9 +503,9 @@ Partial Public Class MainForm
                                     mac.Wait = ReadXmlInteger(xmlMacro, "SCK" & wot.ToString & "_KeyMacro" & kmac.ToString & "_Wait", 0)
                                     If mac.Wait >= 0 Then
 
-                                        ReDim Preserve Applications(look2).Shortcuts(scnt).Macros(kmac)
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).Shortcut = mac.Mode
-                                        Applications(look2).Shortcuts(scnt).Macros(kmac).Sequence = mac.Wait
+                                        ReDim Preserve Applications(look2).ShortcutKeys(scnt).Steps(kmac)
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).Shortcut = mac.Mode
+                                        Applications(look2).ShortcutKeys(scnt).Steps(kmac).Sequence = mac.Wait
 
                                     Else
                                         Exit For
@@ -554,8 +554,8 @@ Partial Public Class MainForm
                 If key.PhysicalKey > 0 And key.LogicalKey > 0 Then
 
                     ReDim Preserve Applications(look2).ReplaceKeys(scnt)
-                    Applications(look2).ReplaceKeys(scnt).PhysicalKey = key.PhysicalKey
-                    Applications(look2).ReplaceKeys(scnt).LogicalKey = key.LogicalKey
+                    Applications(look2).ReplaceKeys(scnt).SourceKey = key.PhysicalKey
+                    Applications(look2).ReplaceKeys(scnt).TargetKey = key.LogicalKey
                     Applications(look2).ReplaceKeys(scnt).Modifiers = key.Modifiers
                     Applications(look2).ReplaceKeys(scnt).Repeat = key.Repeat
                     Applications(look2).ReplaceKeys(scnt).CapsLock = key.CapsLock

@@ -82,7 +82,7 @@ Partial Public Class MainForm
                                 SetValue(elementsub2, "SCK" + ik.ToString + "_CapsLock", (-CType(SCS.CapsLock, Integer)).ToString)
                                 SetValue(elementsub2, "SCK" + ik.ToString + "_NumLock", (-CType(SCS.NumLock, Integer)).ToString)
                                 '●を取り出す
-                                If Not IsNothing(SCS.KeyMacros) Then
+                                If Not IsNothing(SCS.Steps) Then
                                     '<★KM00>要素の作成
                                     Dim elementsub3 As XmlElement = xmlDoc.CreateElement("KeyMacro")
                                     '<●99>要素として書き加える
@@ -90,7 +90,7 @@ Partial Public Class MainForm
                                     ' ll numbers the written macros of this shortcut key only and
                                     ' restarts at 0 for every key.
                                     Dim ll As Integer = 0
-                                    For Each KM As KeyStroke In SCS.KeyMacros
+                                    For Each KM As KeyStroke In SCS.Steps
                                         ' A macro whose Shortcut is 0 is skipped and does not
                                         ' advance ll.
                                         If KM.Shortcut <> 0 Then
@@ -180,15 +180,15 @@ Partial Public Class MainForm
                             ' Both the physical and the logical key must be positive. Otherwise
                             ' the pair is dropped and ik2 does not advance, so ReplaceKey
                             ' numbering stays contiguous.
-                            If RPK.PhysicalKey > 0 And RPK.LogicalKey > 0 Then
+                            If RPK.SourceKey > 0 And RPK.TargetKey > 0 Then
                                 '<●99>要素の作成
                                 Dim element3 As XmlElement = xmlDoc.CreateElement("ReplaceKey" + ik2.ToString)
                                 '属性の追加
                                 element3.SetAttribute("No", ik2.ToString)
                                 '<●99>を追加
                                 element2.AppendChild(element3)
-                                SetValue(element3, "RPK" + ik2.ToString + "_PhysicalKey", CInt(RPK.PhysicalKey).ToString)
-                                SetValue(element3, "RPK" + ik2.ToString + "_LogicalKey", CInt(RPK.LogicalKey).ToString)
+                                SetValue(element3, "RPK" + ik2.ToString + "_PhysicalKey", CInt(RPK.SourceKey).ToString)
+                                SetValue(element3, "RPK" + ik2.ToString + "_LogicalKey", CInt(RPK.TargetKey).ToString)
                                 SetValue(element3, "RPK" + ik2.ToString + "_fsMods", RPK.Modifiers.ToString)
                                 ' This is the same negation as for shortcut keys. A Boolean True
                                 ' is stored as 1.

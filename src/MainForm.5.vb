@@ -6,7 +6,7 @@ Partial Public Class MainForm
     ''' Adds a shortcut key entry to the application owning the selected node, builds its node from
     ''' the shortcut inputs and selects it.
     ''' </summary>
-    Private Sub AddKeyStrokeNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddKeyStrokeButton.Click
+    Private Sub AddKeyStrokeNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button07.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -50,7 +50,7 @@ Partial Public Class MainForm
             ' Combo items line up with KeyTable.Codes by position. Item 0 is the empty choice and
             ' was rejected above.
             Applications(index1).ShortcutKeys(index2).KeyCode = AppUtilities.KeyTable.Codes.ElementAt(Me.ComboBox01.SelectedIndex)
-            Applications(index1).ShortcutKeys(index2).Enabled = Me.CheckBox10.Checked
+            Applications(index1).ShortcutKeys(index2).Repeat = Me.CheckBox10.Checked
             ' Modifier checkboxes add fixed bit weights: CheckBox03 = 1, CheckBox04 = 2,
             ' CheckBox02 = 4, CheckBox11 = 8, SnapEnabledBox = 16. CheckBox04 with SnapEnabledBox
             ' gives 18. UpdateKeyStrokeNode uses the same weights, so both must change together.
@@ -61,8 +61,8 @@ Partial Public Class MainForm
             If Me.CheckBox11.Checked Then Applications(index1).ShortcutKeys(index2).Modifiers += 8
             If Me.SnapEnabledBox.Checked Then Applications(index1).ShortcutKeys(index2).Modifiers += 16
 
-            Applications(index1).ShortcutKeys(index2).PassThrough = Me.CheckBox05.Checked
-            Applications(index1).ShortcutKeys(index2).Repeat = Me.CheckBox12.Checked
+            Applications(index1).ShortcutKeys(index2).CapsLock = Me.CheckBox05.Checked
+            Applications(index1).ShortcutKeys(index2).NumLock = Me.CheckBox12.Checked
 
             Dim tn As TreeNode
             ' The shortcut node is inserted at position index2, which equals the number of
@@ -89,7 +89,7 @@ Partial Public Class MainForm
     ''' Adds a key replacement entry to the application owning the selected node and selects the new
     ''' node.
     ''' </summary>
-    Private Sub AddKeyChordNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddKeyChordButton.Click
+    Private Sub AddKeyChordNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button12.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -126,7 +126,7 @@ Partial Public Class MainForm
             ReDim Preserve Applications(index1).ReplaceKeys(index2)
             Applications(index1).ReplaceKeys(index2).SourceKey = AppUtilities.KeyTable.Codes.ElementAt(Me.ComboBox04.SelectedIndex)
             Applications(index1).ReplaceKeys(index2).TargetKey = AppUtilities.KeyTable.Codes.ElementAt(Me.ComboBox05.SelectedIndex)
-            Applications(index1).ReplaceKeys(index2).Enabled = Me.CheckBox19.Checked
+            Applications(index1).ReplaceKeys(index2).Repeat = Me.CheckBox19.Checked
             ' These are the same weights as for shortcuts, read from CheckBox15 = 1, CheckBox16 =
             ' 2, CheckBox14 = 4, CheckBox13 = 8 and CheckBox20 = 16. UpdateKeyChordNode repeats
             ' them.
@@ -137,8 +137,8 @@ Partial Public Class MainForm
             If Me.CheckBox13.Checked Then Applications(index1).ReplaceKeys(index2).Modifiers += 8
             If Me.CheckBox20.Checked Then Applications(index1).ReplaceKeys(index2).Modifiers += 16
 
-            Applications(index1).ReplaceKeys(index2).PassThrough = Me.CheckBox18.Checked
-            Applications(index1).ReplaceKeys(index2).Repeat = Me.CheckBox17.Checked
+            Applications(index1).ReplaceKeys(index2).CapsLock = Me.CheckBox18.Checked
+            Applications(index1).ReplaceKeys(index2).NumLock = Me.CheckBox17.Checked
 
             Dim tn As TreeNode
             ' Replacement nodes are appended after all existing children, so their position does
@@ -160,7 +160,7 @@ Partial Public Class MainForm
     ''' Appends a macro step of the chosen kind to a shortcut entry and adds a matching level 3
     ''' node.
     ''' </summary>
-    Private Sub AddMacroStep(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddMacroStepButton.Click
+    Private Sub AddMacroStep(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button08.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -306,7 +306,7 @@ Partial Public Class MainForm
     ''' Writes the title, file name and enabled state of the selected application and refreshes its
     ''' node text.
     ''' </summary>
-    Private Sub SaveProfileSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveProfileButton.Click
+    Private Sub SaveProfileSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button05.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -318,8 +318,8 @@ Partial Public Class MainForm
                 DialogHelper.ShowMessage(Me, "グローバル設定は変更できません！", AppUtilities.AppInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
-            ' An empty title ends the handler without a message and leaves the entry unchanged. An
-            ' empty file name is accepted.
+            ' An empty file name ends the handler without a message and leaves the entry unchanged.
+            ' An empty title is accepted.
             If Me.TextBox01.Text = "" Then Exit Sub
 
             Dim pp1 As TreeNode
@@ -327,13 +327,13 @@ Partial Public Class MainForm
             Dim index1 As Integer
             index1 = pp1.Tag
 
-            Applications(index1).FileName = Me.TextBox02.Text
-            Applications(index1).Title = Me.TextBox01.Text
-            Applications(index1).IsEnabled = Me.CheckBox01.Checked
+            Applications(index1).AppName = Me.TextBox02.Text
+            Applications(index1).FileName = Me.TextBox01.Text
+            Applications(index1).FindMode = Me.CheckBox01.Checked
 
-            ' The node text is the title and the file name, each in double quotes; title Memo and
-            ' file memo.exe show as "Memo" ： "memo.exe".
-            pp1.Text = """" & Applications(index1).Title & """ ： """ & Applications(index1).FileName & """"
+            ' The node text is the file name and the title, each in double quotes; file memo.exe
+            ' and title Memo show as "memo.exe" ： "Memo".
+            pp1.Text = """" & Applications(index1).FileName & """ ： """ & Applications(index1).AppName & """"
             _hasUnsavedChanges = True
 
         Catch ex As Exception
@@ -345,7 +345,7 @@ Partial Public Class MainForm
     ''' Rewrites the selected shortcut in place. The index comes from the node tag, so the array is
     ''' not resized and the node keeps its position.
     ''' </summary>
-    Private Sub UpdateKeyStrokeNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpdateKeyStrokeButton.Click
+    Private Sub UpdateKeyStrokeNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button06.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -362,7 +362,7 @@ Partial Public Class MainForm
             index2 = CType(Strings.Right(pp1.Tag.ToString, Len(pp1.Tag.ToString) - 1), Integer)
 
             Applications(index1).ShortcutKeys(index2).KeyCode = AppUtilities.KeyTable.Codes.ElementAt(Me.ComboBox01.SelectedIndex)
-            Applications(index1).ShortcutKeys(index2).Enabled = Me.CheckBox10.Checked
+            Applications(index1).ShortcutKeys(index2).Repeat = Me.CheckBox10.Checked
             Applications(index1).ShortcutKeys(index2).Modifiers = 0
             If Me.CheckBox04.Checked Then Applications(index1).ShortcutKeys(index2).Modifiers += 2
             If Me.CheckBox03.Checked Then Applications(index1).ShortcutKeys(index2).Modifiers += 1
@@ -370,8 +370,8 @@ Partial Public Class MainForm
             If Me.CheckBox11.Checked Then Applications(index1).ShortcutKeys(index2).Modifiers += 8
             If Me.SnapEnabledBox.Checked Then Applications(index1).ShortcutKeys(index2).Modifiers += 16
 
-            Applications(index1).ShortcutKeys(index2).PassThrough = Me.CheckBox05.Checked
-            Applications(index1).ShortcutKeys(index2).Repeat = Me.CheckBox12.Checked
+            Applications(index1).ShortcutKeys(index2).CapsLock = Me.CheckBox05.Checked
+            Applications(index1).ShortcutKeys(index2).NumLock = Me.CheckBox12.Checked
 
             pp1.Text = AppUtilities.ShortcutText(Applications(index1).ShortcutKeys(index2).Modifiers, Applications(index1).ShortcutKeys(index2).KeyCode)
             _hasUnsavedChanges = True
@@ -386,7 +386,7 @@ Partial Public Class MainForm
     ''' Rewrites the selected step in place. Its kind may change, and only the node text is
     ''' refreshed.
     ''' </summary>
-    Private Sub UpdateMacroStep(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpdateMacroStepButton.Click
+    Private Sub UpdateMacroStep(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button09.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -581,7 +581,7 @@ Partial Public Class MainForm
     ''' Rewrites the selected replacement in place with the same checks and bit weights as
     ''' AddKeyChordNode.
     ''' </summary>
-    Private Sub UpdateKeyChordNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpdateKeyChordButton.Click
+    Private Sub UpdateKeyChordNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button11.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -599,15 +599,15 @@ Partial Public Class MainForm
 
             Applications(index1).ReplaceKeys(index2).SourceKey = AppUtilities.KeyTable.Codes.ElementAt(Me.ComboBox04.SelectedIndex)
             Applications(index1).ReplaceKeys(index2).TargetKey = AppUtilities.KeyTable.Codes.ElementAt(Me.ComboBox05.SelectedIndex)
-            Applications(index1).ReplaceKeys(index2).Enabled = Me.CheckBox19.Checked
+            Applications(index1).ReplaceKeys(index2).Repeat = Me.CheckBox19.Checked
             Applications(index1).ReplaceKeys(index2).Modifiers = 0
             If Me.CheckBox16.Checked Then Applications(index1).ReplaceKeys(index2).Modifiers += 2
             If Me.CheckBox15.Checked Then Applications(index1).ReplaceKeys(index2).Modifiers += 1
             If Me.CheckBox14.Checked Then Applications(index1).ReplaceKeys(index2).Modifiers += 4
             If Me.CheckBox13.Checked Then Applications(index1).ReplaceKeys(index2).Modifiers += 8
             If Me.CheckBox20.Checked Then Applications(index1).ReplaceKeys(index2).Modifiers += 16
-            Applications(index1).ReplaceKeys(index2).PassThrough = Me.CheckBox18.Checked
-            Applications(index1).ReplaceKeys(index2).Repeat = Me.CheckBox17.Checked
+            Applications(index1).ReplaceKeys(index2).CapsLock = Me.CheckBox18.Checked
+            Applications(index1).ReplaceKeys(index2).NumLock = Me.CheckBox17.Checked
 
             pp1.Text = AppUtilities.ReplaceText(Applications(index1).ReplaceKeys(index2).Modifiers, Applications(index1).ReplaceKeys(index2).SourceKey, Applications(index1).ReplaceKeys(index2).TargetKey)
             _hasUnsavedChanges = True
@@ -621,7 +621,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Removal is handed off by tree level. The root and any level below 3 are ignored.
     ''' </summary>
-    Private Sub DeleteSelectedItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
+    Private Sub DeleteSelectedItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpButton.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)

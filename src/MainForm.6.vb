@@ -48,9 +48,9 @@ Partial Public Class MainForm
                     ReDim Preserve NewConfig(AddCount)
 
                     '設定キーのコピー
-                    CopyCFG(Applications(i), NewConfig(AddCount))
+                    CopyAppEntry(Applications(i), NewConfig(AddCount))
 
-                    ptmpNode.Nodes.Item(AddCount).Text = """" & NewConfig(AddCount).KeyCombo & """ ： """ & NewConfig(AddCount).KeyName & """"
+                    ptmpNode.Nodes.Item(AddCount).Text = """" & NewConfig(AddCount).FileName & """ ： """ & NewConfig(AddCount).AppName & """"
                     ptmpNode.Nodes.Item(AddCount).Tag = AddCount
 
                     AddCount = AddCount + 1
@@ -70,7 +70,7 @@ Partial Public Class MainForm
             NavigationTree.EndUpdate()
             _hasUnsavedChanges = True
         Catch ex As Exception
-            Ex_Msg()
+            ShowError()
         End Try
     End Sub
 #End Region
@@ -91,7 +91,7 @@ Partial Public Class MainForm
             Dim pIndex As Integer = CInt(tmpNode.Parent.Tag)
             Dim Index As Integer = tmpNode.Index
 
-            If IsNothing(Applications(pIndex).Action) And IsNothing(Applications(pIndex).ReplaceKeys) Then Exit Sub
+            If IsNothing(Applications(pIndex).ShortcutKeys) And IsNothing(Applications(pIndex).ReplaceKeys) Then Exit Sub
 
             Dim NewAction(0) As ShortcutKey
             Dim NewReplace(0) As ReplaceKeyEntry
@@ -106,8 +106,8 @@ Partial Public Class MainForm
             NavigationTree.BeginUpdate()
 
             '登録総設定数を取得
-            If Not IsNothing(Applications(pIndex).Action) Then
-                MaxKey = MaxKey + Applications(pIndex).Action.Count
+            If Not IsNothing(Applications(pIndex).ShortcutKeys) Then
+                MaxKey = MaxKey + Applications(pIndex).ShortcutKeys.Count
             End If
 
             If Not IsNothing(Applications(pIndex).ReplaceKeys) Then
@@ -131,12 +131,12 @@ Partial Public Class MainForm
                                 ReDim Preserve NewAction(k_kcnt)
 
                                 'アクション系の設定をコピー
-                                ComboBoxAction_Add(Applications(pIndex).Action(A_Count), _
+                                CopyShortcutKey(Applications(pIndex).ShortcutKeys(A_Count), _
                                                    NewAction(k_kcnt))
 
                                 '登録テキスト
-                                ptmpNode.Nodes.Item(e).Text = AppUtilities.FormatKey(NewAction(k_kcnt).KeyCode, _
-                                                                                    NewAction(k_kcnt).Modifiers)
+                                ptmpNode.Nodes.Item(e).Text = AppUtilities.ShortcutText(NewAction(k_kcnt).Modifiers, _
+                                                                                    NewAction(k_kcnt).KeyCode)
 
                                 ' The Tag is rewritten to the entry's new index so later lookups
                                 ' by Tag still land on the right array element. For example, "S3"
@@ -159,11 +159,11 @@ Partial Public Class MainForm
                                 ReDim Preserve NewReplace(c_kcnt)
 
                                 'コンボ候補選択の設定をコピー
-                                ComboBoxReplace_Add(Applications(pIndex).ReplaceKeys(E_Count), _
+                                CopyReplaceKeyEntry(Applications(pIndex).ReplaceKeys(E_Count), _
                                                     NewReplace(c_kcnt))
 
                                 '登録テキスト
-                                ptmpNode.Nodes.Item(e).Text = AppUtilities.FormatReplace(NewReplace(c_kcnt).ReplaceMode, _
+                                ptmpNode.Nodes.Item(e).Text = AppUtilities.ReplaceText(NewReplace(c_kcnt).Modifiers, _
                                                                                         NewReplace(c_kcnt).SourceKey, _
                                                                                         NewReplace(c_kcnt).TargetKey)
 
@@ -178,7 +178,7 @@ Partial Public Class MainForm
             Next
 
             'アクションとコンボ候補選択を更新
-            Applications(pIndex).Action = Nothing
+            Applications(pIndex).ShortcutKeys = Nothing
             Applications(pIndex).ReplaceKeys = Nothing
 
             ' NewAction starts with one empty slot, so it is never Nothing. The count check is
@@ -186,7 +186,7 @@ Partial Public Class MainForm
             ' stays Nothing instead.
             If Not k_kcnt = 0 Then
                 If Not IsNothing(NewAction) Then
-                    Applications(pIndex).Action = CType(NewAction.Clone, ShortcutKey())
+                    Applications(pIndex).ShortcutKeys = CType(NewAction.Clone, ShortcutKey())
                 End If
             End If
 
@@ -200,7 +200,7 @@ Partial Public Class MainForm
             _hasUnsavedChanges = True
 
         Catch ex As Exception
-            Ex_Msg()
+            ShowError()
         End Try
     End Sub
 #End Region
@@ -233,7 +233,7 @@ Partial Public Class MainForm
             Dim cnt As Integer = 0
             Dim j As Integer
             ' Kept strokes are renumbered from 0, and their nodes are refreshed in place to match.
-            For j = 0 To Applications(pIndex).Action(i).Strokes.Count - 1
+            For j = 0 To Applications(pIndex).ShortcutKeys(i).Steps.Count - 1
                 If j = Index Then
                     ptmpNode.Nodes.Item(j).Remove()
                 Else
@@ -241,7 +241,7 @@ Partial Public Class MainForm
                     ReDim Preserve NewStrokes(cnt)
 
                     '登録をコピー
-                    CopyKeyStroke(Applications(pIndex).Action(i).Strokes(j), NewStrokes(cnt))
+                    CopyKeyStroke(Applications(pIndex).ShortcutKeys(i).Steps(j), NewStrokes(cnt))
 
                     'ノードオブジェクトを作成（更新）
                     CreateObj_ActionNode(ptmpNode.Nodes.Item(cnt), NewStrokes(cnt), cnt)
@@ -250,16 +250,16 @@ Partial Public Class MainForm
                 End If
             Next
 
-            Applications(pIndex).Action(i).Strokes = Nothing
+            Applications(pIndex).ShortcutKeys(i).Steps = Nothing
             If Not IsNothing(NewStrokes) Then
-                Applications(pIndex).Action(i).Strokes = CType(NewStrokes.Clone, KeyStroke())
+                Applications(pIndex).ShortcutKeys(i).Steps = CType(NewStrokes.Clone, KeyStroke())
             End If
 
             NavigationTree.EndUpdate()
             _hasUnsavedChanges = True
 
         Catch ex As Exception
-            Ex_Msg()
+            ShowError()
         End Try
     End Sub
 #End Region
@@ -269,7 +269,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' キーイベント>キー設定（コピー）
     ''' </summary>
-    Private Sub OnDeleteClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
+    Private Sub OnDeleteClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         Try
             Dim Select_Node As TreeNode = ResolveTreeNode(NavigationTree.SelectedNode)
 
@@ -289,7 +289,7 @@ Partial Public Class MainForm
             End Select
 
         Catch ex As Exception
-            Ex_Msg()
+            ShowError()
         End Try
     End Sub
 #End Region
@@ -329,25 +329,25 @@ Partial Public Class MainForm
             ReDim Preserve Applications(MaxCnt)
             ' The copy goes into a new last slot, so its node, appended at the end, gets Tag
             ' MaxCnt and stays in line with the array.
-            CopyCFG(Applications(Index), Applications(MaxCnt))
+            CopyAppEntry(Applications(Index), Applications(MaxCnt))
 
             Dim NewNode As TreeNode
             ' A node is added only when the copy has a KeyCombo or a KeyName.
-            If Not Applications(MaxCnt).KeyCombo = "" OrElse Not Applications(MaxCnt).KeyName = "" Then
-                NewNode = ptmpNode.Nodes.Add("""" & Applications(MaxCnt).KeyCombo & """ ： """ & Applications(MaxCnt).KeyName & """")
+            If Not Applications(MaxCnt).FileName = "" OrElse Not Applications(MaxCnt).AppName = "" Then
+                NewNode = ptmpNode.Nodes.Add("""" & Applications(MaxCnt).FileName & """ ： """ & Applications(MaxCnt).AppName & """")
                 NewNode.Tag = MaxCnt
                 ' The node colour also sets the selection background when the tree is drawn, so
                 ' new items stand out.
                 NewNode.ForeColor = Color.OrangeRed
 
                 'アクションノードを追加（更新）
-                If Not IsNothing(Applications(MaxCnt).Action) Then
-                    AllAct_Insert(NewNode, Applications(MaxCnt).Action)
+                If Not IsNothing(Applications(MaxCnt).ShortcutKeys) Then
+                    AddShortcutKeyNodes(NewNode, Applications(MaxCnt).ShortcutKeys)
                 End If
 
                 'コンボ候補ノードを追加（更新）
                 If Not IsNothing(Applications(MaxCnt).ReplaceKeys) Then
-                    AddNode_Line(NewNode, Applications(MaxCnt).ReplaceKeys)
+                    AddReplaceKeyNodes(NewNode, Applications(MaxCnt).ReplaceKeys)
                 End If
 
                 NavigationTree.SelectedNode = NewNode
@@ -357,7 +357,7 @@ Partial Public Class MainForm
             _hasUnsavedChanges = True
 
         Catch ex As Exception
-            Ex_Msg()
+            ShowError()
         End Try
     End Sub
 #End Region
@@ -382,7 +382,7 @@ Partial Public Class MainForm
             'アクションインデックスを取得
             Dim Index As Integer = tmpNode.Index
 
-            If IsNothing(Applications(pIndex).Action) And IsNothing(Applications(pIndex).ReplaceKeys) Then Exit Sub
+            If IsNothing(Applications(pIndex).ShortcutKeys) And IsNothing(Applications(pIndex).ReplaceKeys) Then Exit Sub
 
             ' The Tag must hold at least the kind letter and one index digit.
             If Not Len(ptmpNode.Nodes.Item(Index).Tag.ToString) > 1 Then Exit Sub
@@ -392,25 +392,25 @@ Partial Public Class MainForm
             Dim aCombo_Action As Integer = CInt(Microsoft.VisualBasic.Right(ptmpNode.Nodes.Item(Index).Tag.ToString, Len(ptmpNode.Nodes.Item(Index).Tag.ToString) - 1))
             Select Case Microsoft.VisualBasic.Left(ptmpNode.Nodes.Item(Index).Tag.ToString, 1)
                 Case "S"
-                    If IsNothing(Applications(pIndex).Action(aCombo_Action)) Then Exit Sub
+                    If IsNothing(Applications(pIndex).ShortcutKeys(aCombo_Action)) Then Exit Sub
 
                     'コピー先設定の個数を取得してコピー
-                    Dim eNode As Integer = Applications(pIndex).Action.Count
+                    Dim eNode As Integer = Applications(pIndex).ShortcutKeys.Count
                     ' Appending one slot keeps every existing index and tag valid. Inserting the
                     ' node at position eNode, the old shortcut count, puts it after the last "S"
                     ' node and ahead of the "R" nodes, which follow all shortcuts.
-                    ReDim Preserve Applications(pIndex).Action(eNode)
+                    ReDim Preserve Applications(pIndex).ShortcutKeys(eNode)
                     ' A node is created only if the copy's Modifiers value is above zero.
                     ' Otherwise the array still grows, but nothing is shown for the new entry.
-                    ComboBoxAction_Add(Applications(pIndex).Action(aCombo_Action), _
-                                       Applications(pIndex).Action(eNode))
+                    CopyShortcutKey(Applications(pIndex).ShortcutKeys(aCombo_Action), _
+                                       Applications(pIndex).ShortcutKeys(eNode))
 
                     'アクションにキーが登録されているか簡易チェック
-                    If CInt(Applications(pIndex).Action(eNode).Modifiers) > 0 Then
+                    If CInt(Applications(pIndex).ShortcutKeys(eNode).Modifiers) > 0 Then
                         'ノードオブジェクトを作成
                         Dim NewNode As TreeNode = _
-                            ptmpNode.Nodes.Insert(eNode, AppUtilities.FormatKey(Applications(pIndex).Action(eNode).KeyCode, _
-                                                                                Applications(pIndex).Action(eNode).Modifiers))
+                            ptmpNode.Nodes.Insert(eNode, AppUtilities.ShortcutText(Applications(pIndex).ShortcutKeys(eNode).Modifiers, _
+                                                                                Applications(pIndex).ShortcutKeys(eNode).KeyCode))
                         '新しいオブジェクトにタグと色を設定
                         NewNode.Tag = "S" & eNode
                         NewNode.ForeColor = Color.DeepPink
@@ -419,8 +419,8 @@ Partial Public Class MainForm
                         _hasUnsavedChanges = True
 
                         'アクションノードを追加（更新）
-                        If Not IsNothing(Applications(pIndex).Action(eNode).Strokes) Then
-                            AllStroke_Insert(NewNode, Applications(pIndex).Action(eNode).Strokes)
+                        If Not IsNothing(Applications(pIndex).ShortcutKeys(eNode).Steps) Then
+                            AddKeyStrokeNodes(NewNode, Applications(pIndex).ShortcutKeys(eNode).Steps)
                         End If
                     End If
 
@@ -433,7 +433,7 @@ Partial Public Class MainForm
                     ' last in the list. Both copies need a SourceKey and a TargetKey above zero
                     ' before a node is shown.
                     ReDim Preserve Applications(pIndex).ReplaceKeys(eActionIndex)
-                    ComboBoxReplace_Add(Applications(pIndex).ReplaceKeys(aCombo_Action), _
+                    CopyReplaceKeyEntry(Applications(pIndex).ReplaceKeys(aCombo_Action), _
                                         Applications(pIndex).ReplaceKeys(eActionIndex))
 
                     'キーが登録されているか簡易チェック
@@ -442,7 +442,7 @@ Partial Public Class MainForm
 
                         'ノードオブジェクトを作成
                         Dim NewNode As TreeNode = _
-                            ptmpNode.Nodes.Add(AppUtilities.FormatReplace(Applications(pIndex).ReplaceKeys(eActionIndex).ReplaceMode, _
+                            ptmpNode.Nodes.Add(AppUtilities.ReplaceText(Applications(pIndex).ReplaceKeys(eActionIndex).Modifiers, _
                                                                           Applications(pIndex).ReplaceKeys(eActionIndex).SourceKey, _
                                                                           Applications(pIndex).ReplaceKeys(eActionIndex).TargetKey))
                         '新しいオブジェクトにタグと色を設定
@@ -455,7 +455,7 @@ Partial Public Class MainForm
 
             NavigationTree.EndUpdate()
         Catch ex As Exception
-            Ex_Msg()
+            ShowError()
         End Try
     End Sub
 #End Region
@@ -484,25 +484,25 @@ Partial Public Class MainForm
             Dim cIndex As Integer = CInt(tmpNode.Tag)
 
             '登録数を取得
-            Dim MaxAllAction As Integer = Applications(pIndex).Action(i).Strokes.Count
+            Dim MaxAllAction As Integer = Applications(pIndex).ShortcutKeys(i).Steps.Count
 
             'コピー
             NavigationTree.BeginUpdate()
 
             '登録の拡張
-            ReDim Preserve Applications(pIndex).Action(i).Strokes(MaxAllAction)
+            ReDim Preserve Applications(pIndex).ShortcutKeys(i).Steps(MaxAllAction)
 
             '登録をコピー
-            CopyKeyStroke(Applications(pIndex).Action(i).Strokes(cIndex), _
-                          Applications(pIndex).Action(i).Strokes(MaxAllAction))
+            CopyKeyStroke(Applications(pIndex).ShortcutKeys(i).Steps(cIndex), _
+                          Applications(pIndex).ShortcutKeys(i).Steps(MaxAllAction))
 
             ' A node is shown only for a stroke whose Shortcut is not zero.
-            If Not Applications(pIndex).Action(i).Strokes(MaxAllAction).Shortcut = 0 Then
+            If Not Applications(pIndex).ShortcutKeys(i).Steps(MaxAllAction).Shortcut = 0 Then
                 Dim NewNode As TreeNode = ptmpNode.Nodes.Add("")
 
                 'ノードオブジェクトを作成（更新）
                 CreateObj_ActionNode(NewNode, _
-                                     Applications(pIndex).Action(i).Strokes(MaxAllAction), _
+                                     Applications(pIndex).ShortcutKeys(i).Steps(MaxAllAction), _
                                      MaxAllAction)
 
                 NavigationTree.SelectedNode = NewNode
@@ -511,7 +511,7 @@ Partial Public Class MainForm
             NavigationTree.EndUpdate()
             _hasUnsavedChanges = True
         Catch ex As Exception
-            Ex_Msg()
+            ShowError()
         End Try
     End Sub
 #End Region
@@ -623,7 +623,7 @@ Partial Public Class MainForm
     ''' </summary>
     ''' <param name="sender">選択されたコンボボックス</param>
     ''' <param name="e">選択</param>
-    Private Sub OnFirstKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstKeyComboBox.SelectedIndexChanged
+    Private Sub OnFirstKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox04.SelectedIndexChanged
         ' When the chosen key is itself a modifier, the other modifier boxes are disabled and
         ' cleared, and CheckBox20 is forced on.
         Select Case CType(sender, ComboBox).SelectedItem.ToString
@@ -664,7 +664,7 @@ Partial Public Class MainForm
     ''' </summary>
     ''' <param name="sender">選択されたコンボボックス</param>
     ''' <param name="e">選択</param>
-    Private Sub OnSecondKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondKeyComboBox.SelectedIndexChanged
+    Private Sub OnSecondKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox01.SelectedIndexChanged
         Select Case CType(sender, ComboBox).SelectedItem.ToString
 
             Case "LCtrl", "LMenu", "LShift", "LWin", "RCtrl", "RMenu", "RShift", "RWin"
@@ -702,7 +702,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' 登録ファイルを検索
     ''' </summary>
-    Private Sub BrowseExecutable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
+    Private Sub BrowseExecutable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         Dim ret As DialogResult
         Dim s As New OpenFileDialog()
 
@@ -728,7 +728,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' キーイベント>キー設定（移動（上へ））
     ''' </summary>
-    Private Sub MoveNodeUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveUpButton.Click
+    Private Sub MoveNodeUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
         Try
             Dim Select_Node As TreeNode = ResolveTreeNode(NavigationTree.SelectedNode)
 
@@ -769,7 +769,7 @@ Partial Public Class MainForm
             End Select
 
         Catch ex As Exception
-            Ex_Msg()
+            ShowError()
         End Try
     End Sub
 #End Region

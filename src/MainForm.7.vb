@@ -9,7 +9,7 @@ Partial Public Class MainForm
     ''' order is priority order, so a move changes which entry wins. Only the data behind the two
     ''' nodes is swapped; the nodes stay put, and the selection follows the data to Index + 1.
     ''' </summary>
-    Private Sub MoveSelectedNodeDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetDataDownButton.Click
+    Private Sub MoveSelectedNodeDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
 
         Try
             Dim ModifyTargetNode As TreeNode = ResolveTreeNode(NavigationTree.SelectedNode)
@@ -110,7 +110,7 @@ Partial Public Class MainForm
             CopyAppEntry(FromBuffer, Me.Applications(ToTag))
 
             ' Node text has the form "file" ： "title", e.g. "notepad.exe" ： "Untitled".
-            ParentNd.Nodes(FromIndex).Text = """" & Me.Applications(FromTag).FileName & """ ： """ & Me.Applications(FromTag).WindowTitle & """"
+            ParentNd.Nodes(FromIndex).Text = """" & Me.Applications(FromTag).FileName & """ ： """ & Me.Applications(FromTag).AppName & """"
             ParentNd.Nodes(FromIndex).Tag = FromTag
             ' The old children describe the other application, so they are cleared and rebuilt
             ' from the swapped entry. A null key array leaves the node without those children.
@@ -122,7 +122,7 @@ Partial Public Class MainForm
                 AddReplaceKeyNodes(ParentNd.Nodes(FromIndex), Me.Applications(FromTag).ReplaceKeys)
             End If
 
-            ParentNd.Nodes(ToIndex).Text = """" & Me.Applications(ToTag).FileName & """ ： """ & Me.Applications(ToTag).WindowTitle & """"
+            ParentNd.Nodes(ToIndex).Text = """" & Me.Applications(ToTag).FileName & """ ： """ & Me.Applications(ToTag).AppName & """"
             ParentNd.Nodes(ToIndex).Tag = ToTag
             ParentNd.Nodes(ToIndex).Nodes.Clear()
             If Not IsNothing(Me.Applications(ToTag).ShortcutKeys) Then
@@ -204,20 +204,20 @@ Partial Public Class MainForm
                 CopyShortcutKey(ToShortcut, Me.Applications(AppIndex).ShortcutKeys(FromNo))
                 CopyShortcutKey(FromShortcut, Me.Applications(AppIndex).ShortcutKeys(ToNo))
 
-                ParentNd.Nodes(FromIndex).Text = AppUtilities.GetShortcutKeyText(Me.Applications(AppIndex).ShortcutKeys(FromNo).KeyCode, Me.Applications(AppIndex).ShortcutKeys(FromNo).Modifiers)
+                ParentNd.Nodes(FromIndex).Text = AppUtilities.ShortcutText(Me.Applications(AppIndex).ShortcutKeys(FromNo).Modifiers, Me.Applications(AppIndex).ShortcutKeys(FromNo).KeyCode)
                 ParentNd.Nodes(FromIndex).Tag = "S" & CStr(FromNo)
                 ' Keystroke children belong to the shortcut now stored in this slot, so they are
                 ' rebuilt.
                 ParentNd.Nodes(FromIndex).Nodes.Clear()
-                If Not IsNothing(Me.Applications(AppIndex).ShortcutKeys(FromNo).KeyStrokes) Then
-                    AddKeyStrokeNodes(ParentNd.Nodes(FromIndex), Me.Applications(AppIndex).ShortcutKeys(FromNo).KeyStrokes)
+                If Not IsNothing(Me.Applications(AppIndex).ShortcutKeys(FromNo).Steps) Then
+                    AddKeyStrokeNodes(ParentNd.Nodes(FromIndex), Me.Applications(AppIndex).ShortcutKeys(FromNo).Steps)
                 End If
 
-                ParentNd.Nodes(ToIndex).Text = AppUtilities.GetShortcutKeyText(Me.Applications(AppIndex).ShortcutKeys(ToNo).KeyCode, Me.Applications(AppIndex).ShortcutKeys(ToNo).Modifiers)
+                ParentNd.Nodes(ToIndex).Text = AppUtilities.ShortcutText(Me.Applications(AppIndex).ShortcutKeys(ToNo).Modifiers, Me.Applications(AppIndex).ShortcutKeys(ToNo).KeyCode)
                 ParentNd.Nodes(ToIndex).Tag = "S" & CStr(ToNo)
                 ParentNd.Nodes(ToIndex).Nodes.Clear()
-                If Not IsNothing(Me.Applications(AppIndex).ShortcutKeys(ToNo).KeyStrokes) Then
-                    AddKeyStrokeNodes(ParentNd.Nodes(ToIndex), Me.Applications(AppIndex).ShortcutKeys(ToNo).KeyStrokes)
+                If Not IsNothing(Me.Applications(AppIndex).ShortcutKeys(ToNo).Steps) Then
+                    AddKeyStrokeNodes(ParentNd.Nodes(ToIndex), Me.Applications(AppIndex).ShortcutKeys(ToNo).Steps)
                 End If
             ElseIf KeyKind = UCase("RR") Then
                 CopyReplaceKeyEntry(Me.Applications(AppIndex).ReplaceKeys(ToNo), ToReplace)
@@ -227,10 +227,10 @@ Partial Public Class MainForm
 
                 ' Replace-entry nodes are only retitled and retagged; this branch adds and clears
                 ' no children.
-                ParentNd.Nodes(FromIndex).Text = AppUtilities.GetReplaceKeyText(Me.Applications(AppIndex).ReplaceKeys(FromNo).SourceKey, Me.Applications(AppIndex).ReplaceKeys(FromNo).TargetKey, Me.Applications(AppIndex).ReplaceKeys(FromNo).TargetModifiers)
+                ParentNd.Nodes(FromIndex).Text = AppUtilities.ReplaceText(Me.Applications(AppIndex).ReplaceKeys(FromNo).Modifiers, Me.Applications(AppIndex).ReplaceKeys(FromNo).SourceKey, Me.Applications(AppIndex).ReplaceKeys(FromNo).TargetKey)
                 ParentNd.Nodes(FromIndex).Tag = "R" & CStr(FromNo)
 
-                ParentNd.Nodes(ToIndex).Text = AppUtilities.GetReplaceKeyText(Me.Applications(AppIndex).ReplaceKeys(ToNo).SourceKey, Me.Applications(AppIndex).ReplaceKeys(ToNo).TargetKey, Me.Applications(AppIndex).ReplaceKeys(ToNo).TargetModifiers)
+                ParentNd.Nodes(ToIndex).Text = AppUtilities.ReplaceText(Me.Applications(AppIndex).ReplaceKeys(ToNo).Modifiers, Me.Applications(AppIndex).ReplaceKeys(ToNo).SourceKey, Me.Applications(AppIndex).ReplaceKeys(ToNo).TargetKey)
                 ParentNd.Nodes(ToIndex).Tag = "R" & CStr(ToNo)
             End If
             Me.NavigationTree.EndUpdate()
@@ -274,7 +274,7 @@ Partial Public Class MainForm
             AppIndex = CInt(CurrentNd.Parent.Parent.Tag)
             ' A parent Tag of "S4" gives a KeyIndex of 4.
             KeyIndex = CInt(Strings.Right(CurrentNd.Parent.Tag.ToString(), Len(CurrentNd.Parent.Tag.ToString()) - 1))
-            If IsNothing(Me.Applications(AppIndex).ShortcutKeys(KeyIndex).KeyStrokes) Then
+            If IsNothing(Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps) Then
                 Exit Sub
             End If
 
@@ -282,12 +282,12 @@ Partial Public Class MainForm
             ' Level-3 Tags are plain integers indexing KeyStrokes.
             FromNo = CInt(ParentNd.Nodes(FromIndex).Tag)
             ToNo = CInt(ParentNd.Nodes(ToIndex).Tag)
-            CopyKeyStroke(Me.Applications(AppIndex).ShortcutKeys(KeyIndex).KeyStrokes(ToNo), ToStroke)
-            CopyKeyStroke(Me.Applications(AppIndex).ShortcutKeys(KeyIndex).KeyStrokes(FromNo), FromStroke)
-            CopyKeyStroke(ToStroke, Me.Applications(AppIndex).ShortcutKeys(KeyIndex).KeyStrokes(FromNo))
-            CopyKeyStroke(FromStroke, Me.Applications(AppIndex).ShortcutKeys(KeyIndex).KeyStrokes(ToNo))
-            UpdateKeyStrokeNode(TargetNode.Parent.Nodes(FromIndex), Me.Applications(AppIndex).ShortcutKeys(KeyIndex).KeyStrokes(FromNo), FromNo)
-            UpdateKeyStrokeNode(TargetNode.Parent.Nodes(ToIndex), Me.Applications(AppIndex).ShortcutKeys(KeyIndex).KeyStrokes(ToNo), ToNo)
+            CopyKeyStroke(Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(ToNo), ToStroke)
+            CopyKeyStroke(Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(FromNo), FromStroke)
+            CopyKeyStroke(ToStroke, Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(FromNo))
+            CopyKeyStroke(FromStroke, Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(ToNo))
+            CreateObj_ActionNode(TargetNode.Parent.Nodes(FromIndex), Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(FromNo), FromNo)
+            CreateObj_ActionNode(TargetNode.Parent.Nodes(ToIndex), Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(ToNo), ToNo)
             Me.NavigationTree.EndUpdate()
 
         Catch ex As Exception
@@ -300,7 +300,7 @@ Partial Public Class MainForm
     ''' Yes selects add mode and No selects full overwrite, matching the button labels set just
     ''' below.
     ''' </summary>
-    Private Sub ImportSettingsClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportMenu.Click
+    Private Sub ImportSettingsClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button01.Click
         Dim StgOverWriteRdr As New DialogHelper.DialogButtonTexts
         StgOverWriteRdr.CancelButtonText = "きゃんせる！"
         StgOverWriteRdr.NoButtonText = "全設定上書き"
@@ -347,7 +347,7 @@ Partial Public Class MainForm
     ''' When ExportTarget is True, all settings are exported through SaveToXml. When it is False,
     ''' only the selected application is exported through SaveProfileToXml.
     ''' </summary>
-    Private Sub ExportSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenu.Click
+    Private Sub ExportSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button03.Click
         Dim ExportTarget As Boolean = False
 
         Dim SelectedNd As TreeNode = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -450,7 +450,7 @@ Partial Public Class MainForm
     ''' happens when no node is selected. According to the export help text, the selected-only
     ''' export writes the format this reads.
     ''' </summary>
-    Private Sub ImportSelectedSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecoveryMenu.Click
+    Private Sub ImportSelectedSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         Dim SelectedAPPNd As TreeNode = ResolveTreeNode(Me.NavigationTree.SelectedNode)
         If Not IsNothing(SelectedAPPNd) Then
             If SelectedAPPNd.Level <> 1 Then
@@ -503,7 +503,7 @@ Partial Public Class MainForm
     ''' False selects overwrite mode, so all settings are replaced. The unsaved flag is cleared
     ''' because memory matches the defaults file again.
     ''' </summary>
-    Private Sub ReloadDefaultSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultLoadButton.Click
+    Private Sub ReloadDefaultSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button02.Click
         ' 設定を破棄する
         ' ----------------------------------------------------------------------
         If Me.LoadSettings(Me._defaultSettingsPath, False) Then
@@ -532,7 +532,7 @@ Partial Public Class MainForm
         Return My.Computer.FileSystem.DirectoryExists(strTargetFilePath)
     End Function
 
-    Private Sub SaveSettingsClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingSaveButton.Click
+    Private Sub SaveSettingsClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         ' 設定完了して、ユーザーにその旨を伝達する
         ' ----------------------------------------------------------------------
         Me.Text = AppUtilities.AppInfo.ProductName & " --- " & "設定を保存しています... ---"
@@ -561,7 +561,7 @@ Partial Public Class MainForm
     ''' these strings must equal the combo box items exactly. An unmatched item leaves both controls
     ''' as they were.
     ''' </summary>
-    Private Sub UpdateMouseButtonOptions(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MouseClickKind.SelectedIndexChanged
+    Private Sub UpdateMouseButtonOptions(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox03.SelectedIndexChanged
         If Not (RadioButton04.Checked) Then
             Exit Sub
         End If
@@ -638,7 +638,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub ApplySettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
+    Private Sub ApplySettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultButton.Click
         RefreshStorage()
     End Sub
 
@@ -646,7 +646,7 @@ Partial Public Class MainForm
     ''' Checking AdditionalKey disables the four individual checkboxes. Their Checked values are
     ''' left unchanged.
     ''' </summary>
-    Private Sub SetAdvancedOptionsEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdditionalKey.CheckedChanged
+    Private Sub SetAdvancedOptionsEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox20.CheckedChanged
         CheckBox16.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox15.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox14.Enabled = Not DirectCast(sender, CheckBox).Checked
@@ -656,15 +656,15 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same rule for AdditionalKey2 and its four checkboxes.
     ''' </summary>
-    Private Sub SetSecondaryOptionsEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdditionalKey2.CheckedChanged
+    Private Sub SetSecondaryOptionsEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SnapEnabledBox.CheckedChanged
         CheckBox04.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox03.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox02.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox11.Enabled = Not DirectCast(sender, CheckBox).Checked
     End Sub
 
-    Private Sub ShowOptionsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseMenu.Click
-        My.Forms.OptionsDialog.ShowDialog()
+    Private Sub ShowOptionsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
+        My.Forms.AboutDialog.ShowDialog()
     End Sub
 
 #End Region
@@ -750,7 +750,7 @@ Partial Public Class MainForm
     ''' Moving over the form or a group panel resets the hint to the overview. Individual controls
     ''' set their own text on hover.
     ''' </summary>
-    Private Sub ShowOverviewHelp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, GroupPanel1.MouseMove, GroupPanel2.MouseMove, GroupPanel3.MouseMove, GroupPanel4.MouseMove
+    Private Sub ShowOverviewHelp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, GroupBox01.MouseMove, GroupBox02.MouseMove, GroupBox03.MouseMove, GroupBox04.MouseMove
         HintLabel.Text = _
             "ここに各項目の説明が表示されます。" & vbNewLine & _
             vbNewLine & _
@@ -770,13 +770,13 @@ Partial Public Class MainForm
             "簡単に注意事項も記載されています。" & vbNewLine
     End Sub
 
-    Private Sub ShowAddHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetAddButton.MouseHover, SetAddButton2.MouseHover, SetAddButton3.MouseHover, SetAddButton4.MouseHover
+    Private Sub ShowAddHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button04.MouseHover, Button07.MouseHover, Button08.MouseHover, Button12.MouseHover
         HintLabel.Text = _
             "[追加]ボタンをクリックすると" & vbNewLine & _
             "記述した設定を新たに追加します。" & vbNewLine
     End Sub
 
-    Private Sub ShowChangeHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetChangeButton.MouseHover, SetChangeButton2.MouseHover, SetChangeButton3.MouseHover, SetChangeButton4.MouseHover
+    Private Sub ShowChangeHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button05.MouseHover, Button06.MouseHover, Button09.MouseHover, Button11.MouseHover
         HintLabel.Text = _
             "[変更]ボタンをクリックすると" & vbNewLine & _
             "編集した内容を設定に反映します。" & vbNewLine
@@ -788,7 +788,7 @@ Partial Public Class MainForm
             "選択された設定と配下を削除します。" & vbNewLine
     End Sub
 
-    Private Sub ShowKeyRepeatHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StgRepeat.MouseHover, StgRepeat2.MouseHover
+    Private Sub ShowKeyRepeatHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox10.MouseHover, CheckBox19.MouseHover
         HintLabel.Text = _
             "キーリピートの有無を指定します。" & vbNewLine & _
             vbNewLine & _
@@ -796,7 +796,7 @@ Partial Public Class MainForm
             "リプレースキーでは、有効推奨です。" & vbNewLine
     End Sub
 
-    Private Sub ShowTargetFileHelp(ByVal sender As Object, ByVal e As System.EventArgs) Handles TargetFileName.MouseHover
+    Private Sub ShowTargetFileHelp(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox01.MouseHover
         HintLabel.Text = _
             "対象のファイル名を指定します。" & vbNewLine & _
             "必ず設定する必要があります。" & vbNewLine & _
@@ -805,7 +805,7 @@ Partial Public Class MainForm
             "既存のグローバル設定に登録して下さい。" & vbNewLine
     End Sub
 
-    Private Sub ShowWindowTitleHelp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TargetWindowCaption.MouseMove
+    Private Sub ShowWindowTitleHelp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox02.MouseMove
         HintLabel.Text = _
             "対象のウィンドウタイトルを指定します。" & vbNewLine & _
             "設定することを推奨します。" & vbNewLine & _
@@ -814,32 +814,32 @@ Partial Public Class MainForm
             "既存のグローバル設定に登録して下さい。" & vbNewLine
     End Sub
 
-    Private Sub ShowTitleMatchHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TitleCaption.MouseHover
+    Private Sub ShowTitleMatchHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox01.MouseHover
         HintLabel.Text = _
             "ウィンドウタイトルの検索方法を指定します。" & vbNewLine & vbNewLine & _
             "無効だと部分一致となり、" & vbNewLine & _
             "有効だと完全一致となります。" & vbNewLine
     End Sub
 
-    Private Sub ShowFileDialogHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TargetBrowseBtn.MouseHover
+    Private Sub ShowFileDialogHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.MouseHover
         HintLabel.Text = _
             "ファイル選択のダイアログを開きます。" & vbNewLine
     End Sub
 
-    Private Sub ShowPhysicalKeyHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PhyKey.MouseHover, PhyKey2.MouseHover
+    Private Sub ShowPhysicalKeyHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox01.MouseHover, ComboBox04.MouseHover
         HintLabel.Text = _
             "物理キーボードのボタンを指定します。" & vbNewLine & _
             "実際に指で押すボタンを設定してください。" & vbNewLine
     End Sub
 
-    Private Sub ShowSendKeyHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TransmitKey.MouseHover, TransmitKey2.MouseHover
+    Private Sub ShowSendKeyHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox02.MouseHover, ComboBox05.MouseHover
         HintLabel.Text = _
             "送信するキーイベントを指定します。" & vbNewLine & _
             "アプリケーションに対して送信する" & vbNewLine & _
             "キーイベントを設定してください。" & vbNewLine
     End Sub
 
-    Private Sub ShowModifierKeyHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox02.MouseHover, CheckBox03.MouseHover, CheckBox04.MouseHover, CheckBox11.MouseHover, CheckBox13.MouseHover, CheckBox14.MouseHover, CheckBox15.MouseHover, CheckBox16.MouseHover, AdditionalKey.MouseHover, AdditionalKey2.MouseHover
+    Private Sub ShowModifierKeyHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox02.MouseHover, CheckBox03.MouseHover, CheckBox04.MouseHover, CheckBox11.MouseHover, CheckBox13.MouseHover, CheckBox14.MouseHover, CheckBox15.MouseHover, CheckBox16.MouseHover, CheckBox20.MouseHover, SnapEnabledBox.MouseHover
         HintLabel.Text = _
             "物理キーと組み合わせる" & vbNewLine & _
             "ファンクション(修飾)キーを指定します。" & vbNewLine & vbNewLine & _
@@ -848,7 +848,7 @@ Partial Public Class MainForm
             "関係なく動作します。" & vbNewLine
     End Sub
 
-    Private Sub ShowConditionHelp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ValidCircumstances.MouseHover, ValidCircumstances2.MouseHover, ValidCircumstances3.MouseHover, ValidCircumstances4.MouseHover
+    Private Sub ShowConditionHelp(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox05.MouseHover, CheckBox12.MouseHover, CheckBox18.MouseHover, CheckBox17.MouseHover
         HintLabel.Text = _
             "動作条件を指定します。" & vbNewLine & vbNewLine & _
             "CapsLockやNumLockがオンの時だけ" & vbNewLine & _
@@ -867,20 +867,20 @@ Partial Public Class MainForm
             "※ウェイトは必要最低限に絞りましょう。"
     End Sub
 
-    Private Sub ShowSendModifierHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdditionalSendKey.MouseHover, AdditionalSendKey2.MouseHover, AdditionalSendKey3.MouseHover, AdditionalSendKey4.MouseHover
+    Private Sub ShowSendModifierHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox06.MouseHover, CheckBox07.MouseHover, CheckBox08.MouseHover, CheckBox09.MouseHover
         HintLabel.Text = _
             "送信キーと組み合わせる" & vbNewLine & _
             "ファンクション(修飾)キーを指定します。" & vbNewLine
     End Sub
 
-    Private Sub ShowClickHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MouseClickKind.MouseHover
+    Private Sub ShowClickHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox03.MouseHover
         HintLabel.Text = _
             "クリックやホイールの操作を指定します。" & vbNewLine & vbNewLine & _
             "クリック時の押して放す間隔は、" & vbNewLine & _
             "ウェイトに記入することで設定可能です。" & vbNewLine
     End Sub
 
-    Private Sub ShowImportHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportMenu.MouseHover
+    Private Sub ShowImportHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button01.MouseHover
         HintLabel.Text = _
             "ファイルから設定をインポートします。" & vbNewLine & _
             "入力の方法は、２種類あります。" & vbNewLine & _
@@ -896,7 +896,7 @@ Partial Public Class MainForm
             "選択したファイルから設定をリカバリします。" & vbNewLine
     End Sub
 
-    Private Sub ShowExportHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenu.MouseHover
+    Private Sub ShowExportHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button03.MouseHover
         HintLabel.Text = _
             "現在の設定をエクスポートします。" & vbNewLine & _
             "出力の方法は、２種類あります。" & vbNewLine & _
@@ -912,18 +912,18 @@ Partial Public Class MainForm
             "サポートしていませんのでご注意ください。" & vbNewLine
     End Sub
 
-    Private Sub ShowResetHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultLoadButton.MouseHover
+    Private Sub ShowResetHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button02.MouseHover
         HintLabel.Text = _
             "現在の設定を初期化した後に、" & vbNewLine & _
             "既定ファイルを読み込みます。" & vbNewLine
     End Sub
 
-    Private Sub ShowSaveDefaultHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingSaveButton.MouseHover
+    Private Sub ShowSaveDefaultHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.MouseHover
         HintLabel.Text = _
             "現在の設定を既定ファイルに保存します。" & vbNewLine
     End Sub
 
-    Private Sub ShowTreeOrderHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetDataUpButton.MouseHover, SetDataDownButton.MouseHover
+    Private Sub ShowTreeOrderHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.MouseHover, CancelButton.MouseHover
         HintLabel.Text = _
             "ツリービューの順番を変更します。" & vbNewLine & _
             vbNewLine & _

@@ -12,7 +12,7 @@ Partial Public Class MainForm
     '--------------------------------------------------------
     ' ヘルプテキスト表示
     '--------------------------------------------------------
-    Private Sub ShowTreeHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsTreeView.MouseHover
+    Private Sub ShowTreeHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NavigationTree.MouseHover
 
         ' An exception while setting the text is swallowed, and the previous hint stays shown.
         Try
@@ -43,7 +43,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ShowRebuildHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RebuildButton.MouseHover
+    Private Sub ShowRebuildHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultButton.MouseHover
 
         HintLabel.Text = "ツリーの表示を再構築します。" & vbCrLf & vbCrLf &
             "通常では使用する必要がありません。" & vbCrLf & vbCrLf &
@@ -52,14 +52,14 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ShowCloneHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloneButton.MouseHover
+    Private Sub ShowCloneHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.MouseHover
 
         HintLabel.Text = "選択された項目のクローンを" & vbCrLf &
             "簡単に作成することができます。" & vbCrLf & vbCrLf
 
     End Sub
 
-    Private Sub ShowImportHelp2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportButton.MouseHover
+    Private Sub ShowImportHelp2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.MouseHover
 
         HintLabel.Text = "選択したアプリケーション設定にファイルから" & vbCrLf &
             "データを統合入力することができます。" & vbCrLf &
@@ -72,7 +72,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ShowFileInfoHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileInfoButton.MouseHover
+    Private Sub ShowFileInfoHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeEnabledBox.MouseHover
 
         HintLabel.Text = "ファイル名とウィンドウタイトルを簡単取得します。" & vbCrLf & vbCrLf &
             "取得モードをオンにしてから、情報取得したい" & vbCrLf &
@@ -85,7 +85,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ShowMouseInfoHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MouseInfoButton.MouseHover
+    Private Sub ShowMouseInfoHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumClockBox.MouseHover
 
         HintLabel.Text = "マウスの絶対座標を簡単取得します。" & vbCrLf & vbCrLf &
             "取得モードをオンにしてから、情報取得したい" & vbCrLf &
@@ -102,13 +102,13 @@ Partial Public Class MainForm
     ''' Unlike the other hints, this uses MouseEnter, so the text changes at once instead of after
     ''' the hover delay.
     ''' </summary>
-    Private Sub ShowDeleteHelp2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.MouseEnter
+    Private Sub ShowDeleteHelp2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpButton.MouseEnter
 
         HintLabel.Text = "選択された設定を削除します。" & vbCrLf
 
     End Sub
 
-    Private Sub ShowVersionHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VersionButton.MouseHover
+    Private Sub ShowVersionHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.MouseHover
 
         HintLabel.Text = "バージョン情報を表示します。" & vbCrLf
 
@@ -184,7 +184,7 @@ Partial Public Class MainForm
     '--------------------------------------------------------
     ' 動作モードの選択
     '--------------------------------------------------------
-    Private Sub SetModeZero(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeZeroMenuItem.Click
+    Private Sub SetModeZero(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OperationMode0MenuItem.Click
 
         ' DisplayMode is assigned before UpdateOperationModeChecks runs, so that call sees the new
         ' value.
@@ -193,14 +193,14 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub SetModeOne(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeOneMenuItem.Click
+    Private Sub SetModeOne(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OperationMode1MenuItem.Click
 
         DisplayMode = 1
         UpdateOperationModeChecks()
 
     End Sub
 
-    Private Sub SetModeTwo(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeTwoMenuItem.Click
+    Private Sub SetModeTwo(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OperationMode2MenuItem.Click
 
         DisplayMode = 2
         UpdateOperationModeChecks()

@@ -84,8 +84,8 @@ Partial Public Class MainForm
                 'IpcClientChannel オブジェクトを生成 名前を指定する必要はない
                 Dim chC As IpcClientChannel
                 chC = New IpcClientChannel
-                'チャネルを登録
-                ChannelServices.RegisterChannel(chC, True)
+                'チャネルを登録 (セキュリティは、チャネルが対応している場合のみ)
+                ChannelServices.RegisterChannel(chC, TypeOf chC Is ISecurableChannel)
                 'リモートオブジェクトの取得
                 _ipcClient = CType(Activator.GetObject(GetType(IpcClient), "ipc://kbbIpcServer/kbbIpcClass"), IpcClient)
                 'クライアント側から呼び出し
@@ -104,8 +104,8 @@ Partial Public Class MainForm
             Try
                 'IpcServerChannel オブジェクトを生成
                 Dim chS As New IpcServerChannel("kbbIpcServer")
-                'チャネルを登録
-                ChannelServices.RegisterChannel(chS, True)
+                'チャネルを登録 (セキュリティは、チャネルが対応している場合のみ)
+                ChannelServices.RegisterChannel(chS, TypeOf chS Is ISecurableChannel)
                 'Clientからの接続を制限をなくす
                 LifetimeServices.LeaseTime = TimeSpan.Zero
                 'リモートオブジェクトの生成
@@ -184,9 +184,10 @@ Partial Public Class MainForm
     ''' starts in the tray.
     ''' </summary>
     Private Sub HideOnStartup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' ShowInTaskbar recreates the window, which Mono shows again unless it comes before hiding.
+        ShowInTaskbar = True
         Visible = False
         Me.Opacity = 100
-        ShowInTaskbar = True
     End Sub
     ''' <summary>
     ''' Wakes an earlier copy and exits, or else sets the paths beside the program, loads the INI
@@ -194,11 +195,13 @@ Partial Public Class MainForm
     ''' hook.
     ''' </summary>
     Private Sub InitializeMainForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Mono raises Load again whenever the window is recreated or shown; by then the hook is in.
+        If _keyboardHookHandle <> IntPtr.Zero Then Exit Sub
         InitializeSingleInstance()
-        Dim baseName As String = Path.Combine(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName)
+        Dim baseName As String = Path.ChangeExtension(Assembly.GetExecutingAssembly.Location, Nothing)
         _fifthText = baseName & ".ini"
         _defaultSettingsPath = baseName & ".xml"
-        _exportDirectory = Path.Combine(My.Application.Info.DirectoryPath, "Backup")
+        _exportDirectory = Path.Combine(Path.GetDirectoryName(baseName), "Backup")
 
         LoadSettings(_fifthText)
         SetTreeChecked(_isWaiting)

@@ -1,0 +1,136 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Runs the program's MainForm default instance on one UI thread, as the program starts it, and
+''' answers the dialogs that its handlers open.
+''' </summary>
+Public Module Ui
+
+    Public Form As MainForm
+    Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Dir As String = Path.GetDirectoryName(GetType(MainForm).Assembly.Location)
+    Public ReadOnly IniPath As String = Path.Combine(Dir, "AppInput.ini")
+    Public ReadOnly XmlPath As String = Path.Combine(Dir, "AppInput.xml")
+    Private ReadOnly _started As New ManualResetEvent(False)
+    Private _thread As Thread
+
+    ''' <summary>
+    ''' Starts the program's form once per test run, from the INI text given (or none).
+    ''' </summary>
+    Public Sub Start(Optional ByVal ini As String = Nothing)
+        SyncLock Messages
+            If _thread IsNot Nothing Then Return
+            File.Delete(XmlPath)
+            File.Delete(IniPath)
+            If ini IsNot Nothing Then File.WriteAllText(IniPath, ini)
+            _thread = New Thread(Sub()
+                                     Form = Global.App.Input.My.MyProject.Forms.MainForm
+                                     Form.Show()
+                                     _started.Set()
+                                     Application.Run()
+                                 End Sub)
+            _thread.SetApartmentState(ApartmentState.STA)
+            _thread.IsBackground = True
+            _thread.Start()
+            _started.WaitOne()
+            Application.DoEvents()
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' Runs action on the UI thread; each dialog it opens, in turn, gets the next answer.
+    ''' </summary>
+    Public Sub Run(ByVal action As Action, ParamArray answers() As Action(Of Form))
+        Dim done As IAsyncResult = Form.BeginInvoke(action)
+        Dim answered As Integer = 0
+        Dim deadline As Date = Now.AddSeconds(30)
+        Do Until done.IsCompleted
+            Thread.Sleep(50)
+            Form.Invoke(Sub()
+                            Dim dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                            If dlg IsNot Nothing Then
+                                Assert.True(answered < answers.Length, "unexpected dialog " & dlg.Text & " " & MessageText(dlg))
+                                answered += 1
+                                answers(answered - 1)(dlg)
+                            End If
+                        End Sub)
+            If Now > deadline Then Throw New TimeoutException()
+        Loop
+        Form.EndInvoke(done)
+        Assert.Equal(answers.Length, answered)
+    End Sub
+
+    Public Function OnUi(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(Form.Invoke(f), T)
+    End Function
+
+    ''' <summary>
+    ''' Answers a message box with OK and keeps its text in Messages.
+    ''' </summary>
+    Public ReadOnly Ok As Action(Of Form) = Sub(dlg)
+                                               Messages.Add(MessageText(dlg))
+                                               dlg.DialogResult = DialogResult.OK
+                                           End Sub
+
+    Private Function MessageText(ByVal dlg As Form) As String
+        Dim field As FieldInfo = dlg.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(field Is Nothing, "", CStr(field.GetValue(dlg)))
+    End Function
+
+    ''' <summary>
+    ''' Clicks the button captioned text, as in the three-choice dialog.
+    ''' </summary>
+    Public Function Choose(ByVal text As String) As Action(Of Form)
+        Return Sub(dlg) dlg.Controls.OfType(Of Button).First(Function(b) b.Text = text).PerformClick()
+    End Function
+
+    ''' <summary>
+    ''' Answers an open or save file dialog with the path.
+    ''' </summary>
+    Public Function PickFile(ByVal path As String) As Action(Of Form)
+        Return Sub(dlg)
+                   Dim owner As Object = dlg.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)
+                   Dim combo As ComboBox = CType(Field(owner, "fileNameComboBox"), ComboBox)
+                   combo.Text = path
+                   CType(Field(owner, "openSaveButton"), Button).PerformClick()
+               End Sub
+    End Function
+
+    Private Function Field(ByVal o As Object, ByVal name As String) As Object
+        Return GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    ''' <summary>
+    ''' Selects the tree node at the index path from the root, e.g. (1, 0) is the first hotkey of
+    ''' the second application.
+    ''' </summary>
+    Public Sub SelectNode(ParamArray path() As Integer)
+        Run(Sub()
+                Dim node As TreeNode = Form.NavigationTree.Nodes(0)
+                For Each i As Integer In path
+                    node = node.Nodes(i)
+                Next
+                Form.NavigationTree.SelectedNode = node
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The tree as lines of node text, indented two spaces a level below the root.
+    ''' </summary>
+    Public Function TreeText() As String
+        Return OnUi(Function()
+                      Dim lines As New List(Of String)
+                      AddLines(Form.NavigationTree.Nodes(0).Nodes, "", lines)
+                      Return String.Join(vbLf, lines)
+                  End Function)
+    End Function
+
+    Private Sub AddLines(ByVal nodes As TreeNodeCollection, ByVal indent As String, ByVal lines As List(Of String))
+        For Each n As TreeNode In nodes
+            lines.Add(indent & n.Text)
+            AddLines(n.Nodes, indent & "  ", lines)
+        Next
+    End Sub
+
+End Module

@@ -303,6 +303,33 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
+    ''' Adds an application entry from the file name, title and exact-match inputs, as
+    ''' SaveProfileSettings writes them into an existing one, and selects its new node.
+    ''' </summary>
+    Private Sub AddProfile(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button04.Click
+        Try
+            If Me.TextBox01.Text = "" Then Exit Sub
+
+            Dim index1 As Integer = Applications.Length
+            ReDim Preserve Applications(index1)
+            Applications(index1).AppName = Me.TextBox02.Text
+            Applications(index1).FileName = Me.TextBox01.Text
+            Applications(index1).FindMode = Me.CheckBox01.Checked
+
+            Dim tn As TreeNode
+            tn = Me.NavigationTree.Nodes(0).Nodes.Add("""" & Applications(index1).FileName & """ ： """ & Applications(index1).AppName & """")
+            tn.Tag = index1
+            tn.ForeColor = Color.OrangeRed
+
+            Me.NavigationTree.SelectedNode = tn
+            _hasUnsavedChanges = True
+
+        Catch ex As Exception
+            ShowError()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Writes the title, file name and enabled state of the selected application and refreshes its
     ''' node text.
     ''' </summary>

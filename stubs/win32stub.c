@@ -94,6 +94,7 @@ static void out(const char *fmt, ...)
 
 #define MONO(ret, name, args) static ret (*name) args
 MONO(void *, mono_get_root_domain, (void));
+MONO(void *, mono_domain_get, (void));
 MONO(void *, mono_thread_attach, (void *));
 MONO(void, mono_thread_detach, (void *));
 MONO(void *, mono_image_loaded, (const char *));
@@ -107,15 +108,18 @@ MONO(void, mono_runtime_object_init, (void *));
 MONO(void *, mono_runtime_invoke, (void *, void *, void **, void **));
 MONO(uint32_t, mono_gchandle_new, (void *, int));
 MONO(void *, mono_gchandle_get_target, (uint32_t));
+MONO(void *, mono_threads_enter_gc_unsafe_region, (void **));
+MONO(void, mono_threads_exit_gc_unsafe_region, (void *, void **));
 static void *swf; /* System.Windows.Forms, NULL when not under WinForms */
 
 static int mono_load(void)
 {
 #define LOAD(name) if (!(*(void **)&name = dlsym(RTLD_DEFAULT, #name))) return 0
-    LOAD(mono_get_root_domain); LOAD(mono_thread_attach); LOAD(mono_thread_detach); LOAD(mono_image_loaded);
+    LOAD(mono_get_root_domain); LOAD(mono_domain_get); LOAD(mono_thread_attach); LOAD(mono_thread_detach); LOAD(mono_image_loaded);
     LOAD(mono_get_corlib); LOAD(mono_class_from_name); LOAD(mono_class_get_method_from_name);
     LOAD(mono_class_get_type); LOAD(mono_type_get_object); LOAD(mono_object_new);
     LOAD(mono_runtime_object_init); LOAD(mono_runtime_invoke); LOAD(mono_gchandle_new); LOAD(mono_gchandle_get_target);
+    LOAD(mono_threads_enter_gc_unsafe_region); LOAD(mono_threads_exit_gc_unsafe_region);
     return (swf = mono_image_loaded("System.Windows.Forms")) != NULL;
 }
 
@@ -125,44 +129,52 @@ static void *mcall(void *cls, const char *method, int n, void *obj, void **args)
     return mono_runtime_invoke(mono_class_get_method_from_name(cls, method, n), obj, args, &exc);
 }
 
-/* a control whose handle belongs to the calling thread, kept alive by a GC handle (0: none) */
+/* a control whose handle belongs to the calling thread, kept alive by a GC handle (0: none).
+   Called from a P/Invoke, so it enters GC-unsafe mode: the GC then scans these frames too. */
 static uint32_t make_invoker(void)
 {
-    void *cls, *ctl;
+    void *cls, *ctl, *cookie, *stack;
+    uint32_t h;
     if (!swf && !mono_load()) return 0;
+    cookie = mono_threads_enter_gc_unsafe_region(&stack);
     cls = mono_class_from_name(swf, "System.Windows.Forms", "Control");
-    ctl = mono_object_new(mono_get_root_domain(), cls);
+    ctl = mono_object_new(mono_domain_get(), cls);
     mono_runtime_object_init(ctl);
     mcall(cls, "get_Handle", 0, ctl, NULL);
-    return mono_gchandle_new(ctl, 0);
+    h = mono_gchandle_new(ctl, 0);
+    mono_threads_exit_gc_unsafe_region(cookie, &stack);
+    return h;
 }
 
 static pthread_mutex_t cmu = PTHREAD_MUTEX_INITIALIZER; /* one cross-thread call at a time */
 static struct { HOOKPROC proc; int code; intptr_t wParam; void *lParam, *result; } pending;
 static void run_pending(void) { pending.result = (void *)pending.proc(pending.code, pending.wParam, pending.lParam); }
 
-static intptr_t call_on(uint32_t invoker, HOOKPROC proc, int code, intptr_t wParam, void *lParam)
+static intptr_t call_on(void *domain, uint32_t invoker, HOOKPROC proc, int code, intptr_t wParam, void *lParam)
 {
     static uint32_t delegate;
-    void *fn = (void *)run_pending, *args[2];
+    void *fn = (void *)run_pending, *args[2], *cookie, *stack;
     intptr_t r;
     pthread_mutex_lock(&cmu);
+    mono_thread_attach(domain);
+    cookie = mono_threads_enter_gc_unsafe_region(&stack);
     if (!delegate) { /* Marshal.GetDelegateForFunctionPointer(run_pending, typeof(MethodInvoker)) */
         args[0] = &fn;
-        args[1] = mono_type_get_object(mono_get_root_domain(), mono_class_get_type(mono_class_from_name(swf, "System.Windows.Forms", "MethodInvoker")));
+        args[1] = mono_type_get_object(mono_domain_get(), mono_class_get_type(mono_class_from_name(swf, "System.Windows.Forms", "MethodInvoker")));
         delegate = mono_gchandle_new(mcall(mono_class_from_name(mono_get_corlib(), "System.Runtime.InteropServices", "Marshal"), "GetDelegateForFunctionPointer", 2, NULL, args), 0);
     }
     pending.proc = proc, pending.code = code, pending.wParam = wParam, pending.lParam = lParam, pending.result = 0;
     args[0] = mono_gchandle_get_target(delegate);
     mcall(mono_class_from_name(swf, "System.Windows.Forms", "Control"), "Invoke", 1, mono_gchandle_get_target(invoker), args);
     r = (intptr_t)pending.result;
+    mono_threads_exit_gc_unsafe_region(cookie, &stack);
     pthread_mutex_unlock(&cmu);
     return r;
 }
 
 /* ---- hooks ---- */
 
-struct hook { intptr_t id; int type; HOOKPROC proc; pthread_t owner; uint32_t invoker; struct hook *next; };
+struct hook { intptr_t id; int type; HOOKPROC proc; pthread_t owner; uint32_t invoker; void *domain; struct hook *next; };
 static struct hook *hooks; /* newest first */
 static intptr_t last_hook = 0x1000;
 static void *input_thread(void *arg);
@@ -178,12 +190,13 @@ intptr_t SetWindowsHookExW(int type, HOOKPROC proc, intptr_t hMod, uint32_t thre
         free(h);
         return 0;
     }
+    h->invoker = type == 13 ? make_invoker() : 0; /* outside the mutex: it runs managed code */
+    h->domain = h->invoker ? mono_domain_get() : NULL;
     pthread_mutex_lock(&mu);
     id = h->id = ++last_hook;
     h->type = type;
     h->proc = proc;
     h->owner = pthread_self();
-    h->invoker = type == 13 ? make_invoker() : 0;
     h->next = hooks;
     hooks = h;
     start = type == 13 && !started && getenv("WIN32_STUB_INPUT");
@@ -222,7 +235,7 @@ static intptr_t chain(intptr_t after, int type, int code, intptr_t wParam, void 
     pthread_mutex_unlock(&mu);
     if (!found.proc) return 0;
     if (found.invoker && !pthread_equal(found.owner, pthread_self()))
-        return call_on(found.invoker, found.proc, code, wParam, lParam);
+        return call_on(found.domain, found.invoker, found.proc, code, wParam, lParam);
     return found.proc(code, wParam, lParam);
 }
 

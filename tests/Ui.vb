@@ -34,7 +34,8 @@ Public Module Ui
             _thread.IsBackground = True
             _thread.Start()
             _started.WaitOne()
-            Application.DoEvents()
+            ' after the form has hidden itself, the user opens the settings window from the tray menu
+            Run(Sub() Form.ShowMenuItem.PerformClick())
         End SyncLock
     End Sub
 

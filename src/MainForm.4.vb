@@ -101,7 +101,8 @@ Partial Public Class MainForm
                                             '<★KM00>タグの下に<★99>要素を挿入
                                             elementsub3.AppendChild(elementsub4)
                                             ' For every kind except the unmatched Keybord
-                                            ' contexts, the same seven tags are written. Mode
+                                            ' contexts, the same seven tags are written, and
+                                            ' mouse actions add the wheel amount. Mode
                                             ' holds the MacroKind as a number for the loader to
                                             ' branch on. If the kind or context matches no case
                                             ' below, the KeyMacro element still exists with only
@@ -157,6 +158,7 @@ Partial Public Class MainForm
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_X", KM.Timestamp.ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Y", KM.Flags.ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_MouseAction", CInt(KM.Context).ToString)
+                                                    SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_MouseWheel", KM.ScanCode.ToString)
 
                                             End Select
                                             ll += 1

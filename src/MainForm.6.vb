@@ -251,7 +251,7 @@ Partial Public Class MainForm
             Next
 
             Applications(pIndex).ShortcutKeys(i).Steps = Nothing
-            If Not IsNothing(NewStrokes) Then
+            If Not cnt = 0 Then
                 Applications(pIndex).ShortcutKeys(i).Steps = CType(NewStrokes.Clone, KeyStroke())
             End If
 
@@ -400,13 +400,13 @@ Partial Public Class MainForm
                     ' node at position eNode, the old shortcut count, puts it after the last "S"
                     ' node and ahead of the "R" nodes, which follow all shortcuts.
                     ReDim Preserve Applications(pIndex).ShortcutKeys(eNode)
-                    ' A node is created only if the copy's Modifiers value is above zero.
-                    ' Otherwise the array still grows, but nothing is shown for the new entry.
+                    ' A node is created only if the copy has a key above zero. Otherwise the
+                    ' array still grows, but nothing is shown for the new entry.
                     CopyShortcutKey(Applications(pIndex).ShortcutKeys(aCombo_Action), _
                                        Applications(pIndex).ShortcutKeys(eNode))
 
                     'アクションにキーが登録されているか簡易チェック
-                    If CInt(Applications(pIndex).ShortcutKeys(eNode).Modifiers) > 0 Then
+                    If CInt(Applications(pIndex).ShortcutKeys(eNode).KeyCode) > 0 Then
                         'ノードオブジェクトを作成
                         Dim NewNode As TreeNode = _
                             ptmpNode.Nodes.Insert(eNode, AppUtilities.ShortcutText(Applications(pIndex).ShortcutKeys(eNode).Modifiers, _

@@ -351,6 +351,10 @@ Partial Public Class MainForm
         Dim ExportTarget As Boolean = False
 
         Dim SelectedNd As TreeNode = ResolveTreeNode(Me.NavigationTree.SelectedNode)
+        ' 選択されたノードが属するアプリケーションを出力する
+        Do While Not IsNothing(SelectedNd) AndAlso SelectedNd.Level > 1
+            SelectedNd = SelectedNd.Parent
+        Loop
         ' With nothing or the root selected there is no single application to export, so all
         ' settings are exported without asking.
         If IsNothing(SelectedNd) OrElse SelectedNd.Level = 0 Then

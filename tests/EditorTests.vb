@@ -5,6 +5,7 @@ Public Class EditorTests
 
     Public Sub New()
         Ui.Start()
+        Ui.Reset()
     End Sub
 
     <Fact>

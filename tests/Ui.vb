@@ -1,5 +1,6 @@
-Imports System.Reflection
-Imports System.Threading
+
+' All tests share the one form, so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Runs the program's MainForm default instance on one UI thread, as the program starts it, and
@@ -101,6 +102,59 @@ Public Module Ui
     Private Function Field(ByVal o As Object, ByVal name As String) As Object
         Return GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
     End Function
+
+    ''' <summary>
+    ''' Back to the global entry alone: the default file is removed and 再読込 reloads it.
+    ''' </summary>
+    Public Sub Reset()
+        File.Delete(XmlPath)
+        Run(Sub() Form.Button02.PerformClick())
+        Messages.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Writes lines into the stand-in's input pipe (key down A0, window PID TITLE, ...) and waits
+    ''' until it has handled them.
+    ''' </summary>
+    Public Sub Send(ParamArray lines() As String)
+        Dim before As Integer = DoneCount()
+        Using w As New StreamWriter(New FileStream(Environment.GetEnvironmentVariable("WIN32_STUB_INPUT"), FileMode.Open, FileAccess.Write))
+            For Each line As String In lines
+                w.Write(line & vbLf)
+            Next
+        End Using
+        WaitFor(Function() DoneCount() >= before + lines.Length)
+    End Sub
+
+    ''' <summary>
+    ''' The lines the stand-in wrote for what the program made Windows do, without its "done" lines.
+    ''' </summary>
+    Public Function Output() As List(Of String)
+        Return OutputLines().Where(Function(l) Not l.StartsWith("done ")).ToList()
+    End Function
+
+    Private Function OutputLines() As String()
+        Dim path As String = Environment.GetEnvironmentVariable("WIN32_STUB_OUTPUT")
+        If Not File.Exists(path) Then Return New String() {}
+        Using r As New StreamReader(New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Return r.ReadToEnd().Split(New Char() {ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+    End Function
+
+    Private Function DoneCount() As Integer
+        Return OutputLines().Count(Function(l) l.StartsWith("done "))
+    End Function
+
+    ''' <summary>
+    ''' Waits up to ten seconds for a condition, then fails.
+    ''' </summary>
+    Public Sub WaitFor(ByVal condition As Func(Of Boolean))
+        Dim deadline As Date = Now.AddSeconds(10)
+        Do Until condition()
+            If Now > deadline Then Throw New TimeoutException()
+            Thread.Sleep(50)
+        Loop
+    End Sub
 
     ''' <summary>
     ''' Selects the tree node at the index path from the root, e.g. (1, 0) is the first hotkey of

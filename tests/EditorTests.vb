@@ -8,16 +8,209 @@ Public Class EditorTests
         Ui.Reset()
     End Sub
 
-    <Fact>
-    Public Sub AddsAndChangesApplications()
+    Private Sub AddApp(ByVal file As String, ByVal title As String)
         Ui.SelectNode(0)
         Ui.Run(Sub()
-                   Form.TextBox01.Text = "notepad.exe"
-                   Form.TextBox02.Text = "Memo"
-                   Form.CheckBox01.Checked = True
+                   Form.TextBox01.Text = file
+                   Form.TextBox02.Text = title
                    Form.Button04.PerformClick()
                End Sub)
-        Assert.Contains("""notepad.exe"" ： ""Memo""", TreeText())
+    End Sub
+
+    Private Sub AddHotkey(ByVal key As String, ParamArray path() As Integer)
+        Ui.SelectNode(path)
+        Ui.Run(Sub()
+                   Form.ComboBox01.SelectedItem = key
+                   For Each c As CheckBox In {Form.CheckBox02, Form.CheckBox03, Form.CheckBox04, Form.CheckBox11, Form.SnapEnabledBox}
+                       c.Checked = False
+                   Next
+                   Form.Button07.PerformClick()
+               End Sub)
+    End Sub
+
+    Private Sub AddReplaceKey(ByVal key As String, ByVal sent As String, ParamArray path() As Integer)
+        Ui.SelectNode(path)
+        Ui.Run(Sub()
+                   Form.ComboBox04.SelectedItem = key
+                   Form.ComboBox05.SelectedItem = sent
+                   For Each c As CheckBox In {Form.CheckBox13, Form.CheckBox14, Form.CheckBox15, Form.CheckBox16, Form.CheckBox20}
+                       c.Checked = False
+                   Next
+                   Form.Button12.PerformClick()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AddsAndChangesApplications()
+        AddApp("notepad.exe", "Memo")
+        Ui.Run(Sub()
+                   Form.TextBox01.Text = "write.exe"
+                   Form.TextBox02.Text = "Doc"
+                   Form.Button05.PerformClick()
+               End Sub)
+        Assert.Equal("""*.*"" ： ""グローバル設定""" & vbLf & """write.exe"" ： ""Doc""", TreeText())
+
+        ' the global entry is not changed; "-" picks an .exe's file name
+        Ui.SelectNode(0)
+        Ui.Run(Sub() Form.Button05.PerformClick(), Ui.Ok)
+        Assert.Equal("グローバル設定は変更できません！", Messages.Last())
+        Dim exe As String = Path.Combine(Ui.Dir, "tool.exe")
+        File.WriteAllText(exe, "")
+        Ui.Run(Sub() Form.SaveButton.PerformClick(), Ui.PickFile(exe))
+        Assert.Equal("tool.exe", OnUi(Function() Form.TextBox01.Text))
+    End Sub
+
+    <Fact>
+    Public Sub AddsAndChangesHotkeys()
+        ' nothing is added without a key
+        AddHotkey("", 0)
+        Assert.Equal("""*.*"" ： ""グローバル設定""", TreeText())
+        Ui.Run(Sub()
+                   Form.ComboBox01.SelectedItem = "A"
+                   Form.CheckBox04.Checked = True
+                   Form.SnapEnabledBox.Checked = True
+                   Form.Button07.PerformClick()
+               End Sub)
+        Ui.Run(Sub()
+                   Form.ComboBox01.SelectedItem = "F2"
+                   Form.CheckBox04.Checked = False
+                   Form.SnapEnabledBox.Checked = False
+                   Form.CheckBox03.Checked = True
+                   Form.CheckBox11.Checked = True
+                   Form.Button06.PerformClick()
+               End Sub)
+        Assert.Equal("""*.*"" ： ""グローバル設定""" & vbLf & "  Win+Alt+F2", TreeText())
+
+        ' a modifier key as the key turns the other modifiers off and Always on, and back
+        Assert.Equal("FalseFalseTrue", OnUi(Function()
+                                                 Form.ComboBox01.SelectedItem = "LShift"
+                                                 Return Form.CheckBox03.Enabled.ToString & Form.CheckBox03.Checked & Form.SnapEnabledBox.Checked
+                                             End Function))
+        Assert.Equal("TrueFalse", OnUi(Function()
+                                            Form.ComboBox01.SelectedItem = "B"
+                                            Return Form.CheckBox03.Enabled.ToString & Form.SnapEnabledBox.Checked
+                                        End Function))
+    End Sub
+
+    <Fact>
+    Public Sub AddsAndChangesSteps()
+        AddHotkey("A", 0)
+        Ui.SelectNode(0, 0)
+        ' each mode enables its own inputs, cleared
+        Assert.Equal("TrueFalse0", OnUi(Function()
+                                             Form.RadioButton01.Checked = True
+                                             Form.NumericUpDown01.Value = 5
+                                             Form.RadioButton02.Checked = True
+                                             Return Form.ComboBox02.Enabled.ToString & Form.NumericUpDown01.Enabled & Form.NumericUpDown01.Value
+                                         End Function))
+        Ui.Run(Sub()
+                   Form.ComboBox02.SelectedItem = "C"
+                   Form.CheckBox09.Checked = True
+                   Form.NumericUpDown03.Value = 50
+                   Form.Button08.PerformClick()
+                   Form.RadioButton01.Checked = True
+                   Form.NumericUpDown01.Value = 10
+                   Form.NumericUpDown02.Value = 20
+                   Form.Button08.PerformClick()
+                   Form.RadioButton04.Checked = True
+                   Form.ComboBox03.SelectedItem = "ホイール アップ"
+                   Form.NumberBox.Value = 3
+                   Form.Button08.PerformClick()
+                   Form.ComboBox03.SelectedItem = "右クリック"
+                   Form.NumericUpDown03.Value = 30
+                   Form.Button08.PerformClick()
+                   Form.RadioButton03.Checked = True
+                   Form.NumericUpDown03.Value = 100
+                   Form.Button08.PerformClick()
+               End Sub)
+        Ui.SelectNode(0, 0, 1)
+        Ui.Run(Sub()
+                   Form.NumericUpDown03.Value = 7
+                   Form.Button09.PerformClick()
+               End Sub)
+        Assert.Equal(String.Join(vbLf, """*.*"" ： ""グローバル設定""", "  A", "    マクロキー： Ctrl+C", "    ウェイト： 7ms",
+                                 "    ホイールアップ： 3回転", "    マウス右クリック： 30ms", "    ウェイト： 100ms"), TreeText())
+    End Sub
+
+    <Fact>
+    Public Sub AddsAndChangesReplaceKeys()
+        AddReplaceKey("A", "B", 0)
+        AddHotkey("C", 0)
+        Ui.SelectNode(0, 1)
+        Ui.Run(Sub()
+                   Form.ComboBox05.SelectedItem = "Enter"
+                   Form.CheckBox14.Checked = True
+                   Form.Button11.PerformClick()
+               End Sub)
+        ' hotkeys stay ahead of replace keys
+        Assert.Equal("""*.*"" ： ""グローバル設定""" & vbLf & "  C" & vbLf & "  Shift+A → Enter", TreeText())
+    End Sub
+
+    <Fact>
+    Public Sub DeletesCopiesAndMoves()
+        AddHotkey("A", 0)
+        AddHotkey("B", 0)
+        AddReplaceKey("C", "D", 0)
+        AddApp("a.exe", "")
+        AddApp("b.exe", "")
+        ' copy a hotkey (after the hotkeys), move it up, and not below a replace key
+        Ui.SelectNode(0, 0)
+        Ui.Run(Sub() Form.ClearButton.PerformClick())
+        Ui.SelectNode(0, 2)
+        Ui.Run(Sub()
+                   Form.ApplyButton.PerformClick()
+                   Form.CancelButton.PerformClick()
+                   Form.CancelButton.PerformClick()
+               End Sub)
+        ' the global entry stays first, others move and copy
+        Ui.SelectNode(1)
+        Ui.Run(Sub() Form.ApplyButton.PerformClick())
+        Ui.Run(Sub() Form.CancelButton.PerformClick())
+        Ui.Run(Sub() Form.ClearButton.PerformClick())
+        Assert.Equal(String.Join(vbLf, """*.*"" ： ""グローバル設定""", "  A", "  B", "  A", "  C → D",
+                                 """b.exe"" ： """"", """a.exe"" ： """"", """a.exe"" ： """""), TreeText())
+
+        ' delete a hotkey, an application, a step (twice); the global entry stays
+        Ui.SelectNode(0, 1)
+        Ui.Run(Sub() Form.HelpButton.PerformClick())
+        Ui.SelectNode(1)
+        Ui.Run(Sub() Form.HelpButton.PerformClick())
+        For i As Integer = 1 To 2
+            Ui.SelectNode(0, 0)
+            Ui.Run(Sub()
+                       Form.RadioButton03.Checked = True
+                       Form.Button08.PerformClick()
+                       Form.HelpButton.PerformClick()
+                   End Sub)
+        Next
+        Ui.SelectNode(0)
+        Ui.Run(Sub() Form.HelpButton.PerformClick(), Ui.Ok)
+        Dim tree As String = String.Join(vbLf, """*.*"" ： ""グローバル設定""", "  A", "  A", "  C → D", """a.exe"" ： """"", """a.exe"" ： """"")
+        Assert.Equal(tree, TreeText())
+        Ui.Run(Sub() Form.DefaultButton.PerformClick())
+        Assert.Equal(tree, TreeText())
+    End Sub
+
+    <Fact>
+    Public Sub ShowsErrorsAndHints()
+        ' a step needs a hotkey: under a replace key it fails with the program's message
+        AddReplaceKey("A", "B", 0)
+        Ui.SelectNode(0, 0)
+        Ui.Run(Sub()
+                   Form.RadioButton03.Checked = True
+                   Form.Button08.PerformClick()
+               End Sub, Ui.Ok)
+        Assert.Equal("処理中にエラーが発生しました。", Messages.Last())
+
+        Dim hover As MethodInfo = GetType(Control).GetMethod("OnMouseHover", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Assert.StartsWith("ファイルから設定をインポートします。", OnUi(Function()
+                                                                    hover.Invoke(Form.Button01, New Object() {EventArgs.Empty})
+                                                                    Return Form.HintLabel.Text
+                                                                End Function))
+        Assert.StartsWith("ツリーの表示を再構築します。", OnUi(Function()
+                                                               hover.Invoke(Form.DefaultButton, New Object() {EventArgs.Empty})
+                                                               Return Form.HintLabel.Text
+                                                           End Function))
     End Sub
 
 End Class

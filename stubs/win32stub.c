@@ -156,7 +156,9 @@ static intptr_t call_on(void *domain, uint32_t invoker, HOOKPROC proc, int code,
     void *fn = (void *)run_pending, *args[2], *cookie, *stack;
     intptr_t r;
     pthread_mutex_lock(&cmu);
-    mono_thread_attach(domain);
+    /* a managed caller (keybd_event from a thread-pool thread) is already attached and in a P/Invoke,
+       where attaching again may wait on a runtime lock, which Mono aborts on */
+    if (!mono_domain_get()) mono_thread_attach(domain);
     cookie = mono_threads_enter_gc_unsafe_region(&stack);
     if (!delegate) { /* Marshal.GetDelegateForFunctionPointer(run_pending, typeof(MethodInvoker)) */
         args[0] = &fn;

@@ -6,5 +6,7 @@
 # LD_PRELOAD, because Mono maps kernel32.dll to its own process.
 d="$(cd "$(dirname "$0")" && pwd)/out"
 [ "$d/AppInput" -nt "$(command -v mono-sgen)" ] || cp "$(command -v mono-sgen)" "$d/AppInput"
+# Windows always has a Desktop folder, where Mono's file dialogs fall back to.
+mkdir -p "$HOME/Desktop"
 export LD_LIBRARY_PATH="$d${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}" LD_PRELOAD="$d/libwin32stub.so" MONO_IOMAP=all
 case "$1" in *AppInput.exe) exec "$d/AppInput" "$@" ;; *) exec mono "$@" ;; esac

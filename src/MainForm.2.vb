@@ -57,14 +57,19 @@ Partial Public Class MainForm
     Private Shared _cursorHookDelegate As NativeMethods.HookProcedure = New NativeMethods.HookProcedure(AddressOf CursorPositionHookProc)
     Private Shared _cursorHookHandle As IntPtr = IntPtr.Zero
 
+    ' Set by the tray Exit item, whose Close() is the only WM_CLOSE that closes the form.
+    Private _exiting As Boolean
+
     <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)>
     Protected Overrides Sub WndProc(ByRef m As Message)
+        Const WM_CLOSE As Integer = &H10
         Const WM_SYSCOMMAND As Integer = &H112
         Dim SC_CLOSE As New IntPtr(&HF060)
         ' The title-bar close button, Alt+F4 and the system menu's Close arrive as WM_SYSCOMMAND
         ' with SC_CLOSE and only hide the window. Close() from the tray Exit item sends WM_CLOSE
-        ' instead, so it still reaches FormClosing.
-        If ((m.Msg = WM_SYSCOMMAND) And (m.WParam = SC_CLOSE)) Then
+        ' instead, so it still reaches FormClosing. Mono sends WM_CLOSE right after SC_CLOSE, so
+        ' any other WM_CLOSE hides the window too.
+        If ((m.Msg = WM_SYSCOMMAND) And (m.WParam = SC_CLOSE)) Or ((m.Msg = WM_CLOSE) And Not _exiting) Then
             'ここではウィンドウを隠すだけ
             Visible = False
         Else
@@ -243,6 +248,10 @@ Partial Public Class MainForm
     ''' deletion and profile save still run.
     ''' </summary>
     Private Sub OnFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Mono's Application.Exit below raises FormClosing again for every open form, this one too.
+        Static closing As Boolean
+        If closing Then Exit Sub
+        closing = True
         ChangeEnabledBox.Checked = False
         NumClockBox.Checked = False
         If _hasUnsavedChanges Then
@@ -321,6 +330,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ExitFromMenu(ByVal sender As Object, ByVal e As EventArgs) Handles ExitMenuItem.Click
+        _exiting = True
         Close()
     End Sub
 

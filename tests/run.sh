@@ -9,7 +9,7 @@ runner="$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/xunit.ru
 work=$(mktemp -d)
 for stage in "-trait Stage=Start" "-notrait Stage=Start -notrait Stage=Exit" "-trait Stage=Exit"; do
     rm -f "$work/in" "$work/out" && mkfifo "$work/in"
-    TMPDIR="$work" WIN32_STUB_INPUT="$work/in" WIN32_STUB_OUTPUT="$work/out" xvfb-run -a -s "-screen 0 1280x800x24" \
+    TMPDIR="$work" WIN32_STUB_INPUT="$work/in" WIN32_STUB_OUTPUT="$work/out" timeout -k 10 900 xvfb-run -a -s "-screen 0 1280x800x24" \
         stubs/run.sh "$runner" tests/bin/Debug/net48/AppInput.Tests.dll -noshadow -noappdomain $stage | tee -a "$work/log" || true
 done
 # xunit's summary lines, added up into one closing line

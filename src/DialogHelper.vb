@@ -4,9 +4,9 @@
 Public Class DialogHelper
 
     Public Class DialogButtonTexts
-        Public YesButtonText As String = "はい"
-        Public NoButtonText As String = "いいえ"
-        Public CancelButtonText As String = "キャンセル"
+        Public YesButtonText As String
+        Public NoButtonText As String
+        Public CancelButtonText As String
     End Class
 
     Public Shared Function ShowMessage(ByVal owner As IWin32Window, ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon) As DialogResult

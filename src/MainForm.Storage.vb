@@ -52,20 +52,8 @@ Partial Public Class MainForm
     Private Sub AppendApplications(ByVal src() As AppEntry, ByRef dst() As AppEntry)
         For Each app As AppEntry In src
             If app.FileName = "*.*" Then
-                If Not IsNothing(app.ShortcutKeys) Then
-                    For Each sk As ShortcutKey In app.ShortcutKeys
-                        Dim n As Integer = If(IsNothing(dst(0).ShortcutKeys), 0, dst(0).ShortcutKeys.Length)
-                        ReDim Preserve dst(0).ShortcutKeys(n)
-                        CopyShortcutKey(sk, dst(0).ShortcutKeys(n))
-                    Next
-                End If
-                If Not IsNothing(app.ReplaceKeys) Then
-                    For Each rk As ReplaceKeyEntry In app.ReplaceKeys
-                        Dim n As Integer = If(IsNothing(dst(0).ReplaceKeys), 0, dst(0).ReplaceKeys.Length)
-                        ReDim Preserve dst(0).ReplaceKeys(n)
-                        CopyReplaceKeyEntry(rk, dst(0).ReplaceKeys(n))
-                    Next
-                End If
+                If Not IsNothing(app.ShortcutKeys) Then dst(0).ShortcutKeys = If(dst(0).ShortcutKeys, New ShortcutKey() {}).Concat(app.ShortcutKeys).ToArray()
+                If Not IsNothing(app.ReplaceKeys) Then dst(0).ReplaceKeys = If(dst(0).ReplaceKeys, New ReplaceKeyEntry() {}).Concat(app.ReplaceKeys).ToArray()
             Else
                 ReDim Preserve dst(dst.Length)
                 CopyAppEntry(app, dst(dst.Length - 1))

@@ -8,38 +8,6 @@ Public Class EditorTests
         Ui.Reset()
     End Sub
 
-    Private Sub AddApp(ByVal file As String, ByVal title As String)
-        Ui.SelectNode(0)
-        Ui.Run(Sub()
-                   Form.TextBox01.Text = file
-                   Form.TextBox02.Text = title
-                   Form.Button04.PerformClick()
-               End Sub)
-    End Sub
-
-    Private Sub AddHotkey(ByVal key As String, ParamArray path() As Integer)
-        Ui.SelectNode(path)
-        Ui.Run(Sub()
-                   Form.ComboBox01.SelectedItem = key
-                   For Each c As CheckBox In {Form.CheckBox02, Form.CheckBox03, Form.CheckBox04, Form.CheckBox11, Form.SnapEnabledBox}
-                       c.Checked = False
-                   Next
-                   Form.Button07.PerformClick()
-               End Sub)
-    End Sub
-
-    Private Sub AddReplaceKey(ByVal key As String, ByVal sent As String, ParamArray path() As Integer)
-        Ui.SelectNode(path)
-        Ui.Run(Sub()
-                   Form.ComboBox04.SelectedItem = key
-                   Form.ComboBox05.SelectedItem = sent
-                   For Each c As CheckBox In {Form.CheckBox13, Form.CheckBox14, Form.CheckBox15, Form.CheckBox16, Form.CheckBox20}
-                       c.Checked = False
-                   Next
-                   Form.Button12.PerformClick()
-               End Sub)
-    End Sub
-
     <Fact>
     Public Sub AddsAndChangesApplications()
         AddApp("notepad.exe", "Memo")
@@ -63,7 +31,8 @@ Public Class EditorTests
     <Fact>
     Public Sub AddsAndChangesHotkeys()
         ' nothing is added without a key
-        AddHotkey("", 0)
+        Ui.SelectNode(0)
+        AddHotkey("")
         Assert.Equal("""*.*"" ： ""グローバル設定""", TreeText())
         Ui.Run(Sub()
                    Form.ComboBox01.SelectedItem = "A"
@@ -94,7 +63,8 @@ Public Class EditorTests
 
     <Fact>
     Public Sub AddsAndChangesSteps()
-        AddHotkey("A", 0)
+        Ui.SelectNode(0)
+        AddHotkey("A")
         Ui.SelectNode(0, 0)
         ' each mode enables its own inputs, cleared
         Assert.Equal("TrueFalse0", OnUi(Function()
@@ -134,8 +104,9 @@ Public Class EditorTests
 
     <Fact>
     Public Sub AddsAndChangesReplaceKeys()
-        AddReplaceKey("A", "B", 0)
-        AddHotkey("C", 0)
+        Ui.SelectNode(0)
+        AddReplaceKey("A", "B")
+        AddHotkey("C")
         Ui.SelectNode(0, 1)
         Ui.Run(Sub()
                    Form.ComboBox05.SelectedItem = "Enter"
@@ -148,11 +119,12 @@ Public Class EditorTests
 
     <Fact>
     Public Sub DeletesCopiesAndMoves()
-        AddHotkey("A", 0)
-        AddHotkey("B", 0)
-        AddReplaceKey("C", "D", 0)
-        AddApp("a.exe", "")
-        AddApp("b.exe", "")
+        Ui.SelectNode(0)
+        AddHotkey("A")
+        AddHotkey("B")
+        AddReplaceKey("C", "D")
+        AddApp("a.exe")
+        AddApp("b.exe")
         ' copy a hotkey (after the hotkeys), move it up, and not below a replace key
         Ui.SelectNode(0, 0)
         Ui.Run(Sub() Form.ClearButton.PerformClick())
@@ -194,7 +166,8 @@ Public Class EditorTests
     <Fact>
     Public Sub ShowsErrorsAndHints()
         ' a step needs a hotkey: under a replace key it fails with the program's message
-        AddReplaceKey("A", "B", 0)
+        Ui.SelectNode(0)
+        AddReplaceKey("A", "B")
         Ui.SelectNode(0, 0)
         Ui.Run(Sub()
                    Form.RadioButton03.Checked = True

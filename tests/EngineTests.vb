@@ -258,41 +258,15 @@ Public Class EngineTests
         Return OnUi(Function() Application.OpenForms.OfType(Of TableClockForm).Count())
     End Function
 
-    ' adds an application entry in the settings window; returns its index under the root
-    Private Function AddApp(ByVal file As String, ByVal title As String, Optional ByVal exact As Boolean = False) As Integer
-        Ui.SelectNode(0)
-        Ui.Run(Sub()
-                   Form.TextBox01.Text = file
-                   Form.TextBox02.Text = title
-                   Form.CheckBox01.Checked = exact
-                   Form.Button04.PerformClick()
-               End Sub)
-        Return OnUi(Function() Form.NavigationTree.Nodes(0).Nodes.Count - 1)
-    End Function
-
-    ' adds a replace key to application app, with only the given modifier/condition boxes checked
+    ' adds a replace key (or a hotkey) to application app
     Private Sub Replace(ByVal app As Integer, ByVal key As String, ByVal sent As String, ParamArray boxes() As CheckBox)
         Ui.SelectNode(app)
-        Ui.Run(Sub()
-                   For Each c As CheckBox In {Form.CheckBox13, Form.CheckBox14, Form.CheckBox15, Form.CheckBox16, Form.CheckBox17, Form.CheckBox18, Form.CheckBox19, Form.CheckBox20}
-                       c.Checked = boxes.Contains(c)
-                   Next
-                   Form.ComboBox04.SelectedItem = key
-                   Form.ComboBox05.SelectedItem = sent
-                   Form.Button12.PerformClick()
-               End Sub)
+        AddReplaceKey(key, sent, boxes)
     End Sub
 
-    ' adds a hotkey to application app and leaves it selected for KeyStep
     Private Sub Hotkey(ByVal app As Integer, ByVal key As String, ParamArray boxes() As CheckBox)
         Ui.SelectNode(app)
-        Ui.Run(Sub()
-                   For Each c As CheckBox In {Form.CheckBox02, Form.CheckBox03, Form.CheckBox04, Form.CheckBox11, Form.SnapEnabledBox, Form.CheckBox05, Form.CheckBox10, Form.CheckBox12}
-                       c.Checked = boxes.Contains(c)
-                   Next
-                   Form.ComboBox01.SelectedItem = key
-                   Form.Button07.PerformClick()
-               End Sub)
+        AddHotkey(key, boxes)
     End Sub
 
     ' adds a step that sends key to the selected hotkey

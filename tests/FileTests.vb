@@ -39,37 +39,6 @@ Public Class FileTests
         Return If(n Is Nothing, Nothing, n.InnerText)
     End Function
 
-    Private Sub AddApp(ByVal name As String, Optional ByVal title As String = "", Optional ByVal exact As Boolean = False)
-        Ui.Run(Sub()
-                   Form.TextBox01.Text = name
-                   Form.TextBox02.Text = title
-                   Form.CheckBox01.Checked = exact
-                   Form.Button04.PerformClick()
-               End Sub)
-    End Sub
-
-    ' Adds a hotkey to the application of the selected node, with only the boxes given checked.
-    Private Sub AddHotkey(ByVal key As String, ParamArray boxes() As CheckBox)
-        Ui.Run(Sub()
-                   Form.ComboBox01.SelectedItem = key
-                   For Each b As CheckBox In {Form.CheckBox04, Form.CheckBox03, Form.CheckBox02, Form.CheckBox11, Form.SnapEnabledBox, Form.CheckBox10, Form.CheckBox05, Form.CheckBox12}
-                       b.Checked = boxes.Contains(b)
-                   Next
-                   Form.Button07.PerformClick()
-               End Sub)
-    End Sub
-
-    Private Sub AddReplace(ByVal physical As String, ByVal sent As String, ParamArray boxes() As CheckBox)
-        Ui.Run(Sub()
-                   Form.ComboBox04.SelectedItem = physical
-                   Form.ComboBox05.SelectedItem = sent
-                   For Each b As CheckBox In {Form.CheckBox16, Form.CheckBox15, Form.CheckBox14, Form.CheckBox13, Form.CheckBox20, Form.CheckBox19, Form.CheckBox18, Form.CheckBox17}
-                       b.Checked = boxes.Contains(b)
-                   Next
-                   Form.Button12.PerformClick()
-               End Sub)
-    End Sub
-
     ' Checking the kind afresh clears its inputs.
     Private Sub AddStep(ByVal kind As RadioButton, ByVal inputs As Action)
         Ui.Run(Sub()
@@ -135,8 +104,8 @@ Public Class FileTests
         AddWait(50)
         AddHotkey("F1", Form.SnapEnabledBox, Form.CheckBox10, Form.CheckBox05)
         AddHotkey("C", Form.CheckBox11, Form.CheckBox03, Form.CheckBox02, Form.CheckBox12)
-        AddReplace("D", "E", Form.CheckBox16, Form.CheckBox15, Form.CheckBox14, Form.CheckBox13, Form.CheckBox19, Form.CheckBox18, Form.CheckBox17)
-        AddReplace("F2", "F3", Form.CheckBox20)
+        AddReplaceKey("D", "E", Form.CheckBox16, Form.CheckBox15, Form.CheckBox14, Form.CheckBox13, Form.CheckBox19, Form.CheckBox18, Form.CheckBox17)
+        AddReplaceKey("F2", "F3", Form.CheckBox20)
         Save()
         Dim saved As String = File.ReadAllText(Ui.XmlPath)
         AddApp("unsaved.exe")
@@ -213,7 +182,7 @@ Public Class FileTests
         Dim xml As String = TempFile("overwrite")
         AddApp("a.exe")
         AddHotkey("A")
-        AddReplace("X", "Y")
+        AddReplaceKey("X", "Y")
         Ui.SelectNode(1)
         Export("選択箇所のみ", xml)
         AddApp("old.exe")
@@ -227,12 +196,12 @@ Public Class FileTests
         AddApp("a.exe")
         AddHotkey("A")
         AddWait(10)
-        AddReplace("A", "B")
+        AddReplaceKey("A", "B")
         Ui.SelectNode(1, 1)
         Export("選択箇所のみ", xml)
         AddApp("b.exe")
         AddHotkey("C")
-        AddReplace("D", "E")
+        AddReplaceKey("D", "E")
         ' only an application node can be merged into
         Ui.SelectNode(2, 0)
         Ui.Run(Sub() Form.ResetButton.PerformClick())

@@ -113,6 +113,46 @@ Public Module Ui
     End Sub
 
     ''' <summary>
+    ''' Adds an application with 追加, which selects its node; returns its index under the root.
+    ''' </summary>
+    Public Function AddApp(ByVal file As String, Optional ByVal title As String = "", Optional ByVal exact As Boolean = False) As Integer
+        Run(Sub()
+                Form.TextBox01.Text = file
+                Form.TextBox02.Text = title
+                Form.CheckBox01.Checked = exact
+                Form.Button04.PerformClick()
+            End Sub)
+        Return OnUi(Function() Form.NavigationTree.Nodes(0).Nodes.Count - 1)
+    End Function
+
+    ''' <summary>
+    ''' Adds a hotkey to the application of the selected node, with only the boxes given checked.
+    ''' </summary>
+    Public Sub AddHotkey(ByVal key As String, ParamArray boxes() As CheckBox)
+        Run(Sub()
+                Form.ComboBox01.SelectedItem = key
+                For Each c As CheckBox In {Form.CheckBox02, Form.CheckBox03, Form.CheckBox04, Form.CheckBox11, Form.SnapEnabledBox, Form.CheckBox05, Form.CheckBox10, Form.CheckBox12}
+                    c.Checked = boxes.Contains(c)
+                Next
+                Form.Button07.PerformClick()
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Adds a replace key to the application of the selected node, with only the boxes given checked.
+    ''' </summary>
+    Public Sub AddReplaceKey(ByVal key As String, ByVal sent As String, ParamArray boxes() As CheckBox)
+        Run(Sub()
+                Form.ComboBox04.SelectedItem = key
+                Form.ComboBox05.SelectedItem = sent
+                For Each c As CheckBox In {Form.CheckBox13, Form.CheckBox14, Form.CheckBox15, Form.CheckBox16, Form.CheckBox17, Form.CheckBox18, Form.CheckBox19, Form.CheckBox20}
+                    c.Checked = boxes.Contains(c)
+                Next
+                Form.Button12.PerformClick()
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Writes lines into the stand-in's input pipe (key down A0, window PID TITLE, ...) and waits
     ''' until it has handled them.
     ''' </summary>

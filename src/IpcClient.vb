@@ -11,4 +11,11 @@ Public Class IpcClient
         RaiseEvent Activated()
     End Sub
 
+    ''' <summary>
+    ''' No lease: the object lives as long as the program (Mono does not honour a zero LeaseTime).
+    ''' </summary>
+    Public Overrides Function InitializeLifetimeService() As Object
+        Return Nothing
+    End Function
+
 End Class

@@ -73,33 +73,14 @@ Public Class EditorTests
                                              Form.RadioButton02.Checked = True
                                              Return Form.ComboBox02.Enabled.ToString & Form.NumericUpDown01.Enabled & Form.NumericUpDown01.Value
                                          End Function))
-        Ui.Run(Sub()
-                   Form.ComboBox02.SelectedItem = "C"
-                   Form.CheckBox09.Checked = True
-                   Form.NumericUpDown03.Value = 50
-                   Form.Button08.PerformClick()
-                   Form.RadioButton01.Checked = True
-                   Form.NumericUpDown01.Value = 10
-                   Form.NumericUpDown02.Value = 20
-                   Form.Button08.PerformClick()
-                   Form.RadioButton04.Checked = True
-                   Form.ComboBox03.SelectedItem = "ホイール アップ"
-                   Form.NumberBox.Value = 3
-                   Form.Button08.PerformClick()
-                   Form.ComboBox03.SelectedItem = "右クリック"
-                   Form.NumericUpDown03.Value = 30
-                   Form.Button08.PerformClick()
-                   Form.RadioButton03.Checked = True
-                   Form.NumericUpDown03.Value = 100
-                   Form.Button08.PerformClick()
-               End Sub)
+        AddSteps()
         Ui.SelectNode(0, 0, 1)
         Ui.Run(Sub()
                    Form.NumericUpDown03.Value = 7
                    Form.Button09.PerformClick()
                End Sub)
         Assert.Equal(String.Join(vbLf, """*.*"" ： ""グローバル設定""", "  A", "    マクロキー： Ctrl+C", "    ウェイト： 7ms",
-                                 "    ホイールアップ： 3回転", "    マウス右クリック： 30ms", "    ウェイト： 100ms"), TreeText())
+                                 "    マウス左クリック： 10ms", "    ホイールアップ： 2回転", "    ウェイト： 10ms"), TreeText())
     End Sub
 
     <Fact>

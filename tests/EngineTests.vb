@@ -60,27 +60,7 @@ Public Class EngineTests
         Dim app As Integer = AddApp("sleep", "")
         Replace(app, "A", "B")
         Hotkey(app, "F1")
-        Ui.Run(Sub()
-                   Form.RadioButton03.Checked = True
-                   Form.RadioButton02.Checked = True
-                   Form.ComboBox02.SelectedItem = "C"
-                   Form.CheckBox09.Checked = True
-                   Form.Button08.PerformClick()
-                   Form.RadioButton01.Checked = True
-                   Form.NumericUpDown01.Value = 100
-                   Form.NumericUpDown02.Value = 200
-                   Form.Button08.PerformClick()
-                   Form.RadioButton04.Checked = True
-                   Form.ComboBox03.SelectedItem = "左クリック"
-                   Form.NumericUpDown03.Value = 10
-                   Form.Button08.PerformClick()
-                   Form.ComboBox03.SelectedItem = "ホイール アップ"
-                   Form.NumberBox.Value = 2
-                   Form.Button08.PerformClick()
-                   Form.RadioButton03.Checked = True
-                   Form.NumericUpDown03.Value = 10
-                   Form.Button08.PerformClick()
-               End Sub)
+        AddSteps()
         Front(_sleep, "Editor")
         Assert.Equal("42 down", Lines("key down 41"))
         Assert.Equal("42 up", Lines("key up 41"))

@@ -153,6 +153,34 @@ Public Module Ui
     End Sub
 
     ''' <summary>
+    ''' Adds to the hotkey of the selected node one step of each kind: Ctrl+C, a move to 100 200,
+    ''' a left click of 10 ms, two wheel turns up and a wait of 10 ms.
+    ''' </summary>
+    Public Sub AddSteps()
+        Run(Sub()
+                Form.RadioButton03.Checked = True
+                Form.RadioButton02.Checked = True
+                Form.ComboBox02.SelectedItem = "C"
+                Form.CheckBox09.Checked = True
+                Form.Button08.PerformClick()
+                Form.RadioButton01.Checked = True
+                Form.NumericUpDown01.Value = 100
+                Form.NumericUpDown02.Value = 200
+                Form.Button08.PerformClick()
+                Form.RadioButton04.Checked = True
+                Form.ComboBox03.SelectedItem = "左クリック"
+                Form.NumericUpDown03.Value = 10
+                Form.Button08.PerformClick()
+                Form.ComboBox03.SelectedItem = "ホイール アップ"
+                Form.NumberBox.Value = 2
+                Form.Button08.PerformClick()
+                Form.RadioButton03.Checked = True
+                Form.NumericUpDown03.Value = 10
+                Form.Button08.PerformClick()
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Writes lines into the stand-in's input pipe (key down A0, window PID TITLE, ...) and waits
     ''' until it has handled them.
     ''' </summary>

@@ -91,6 +91,8 @@ Public NotInheritable Class AboutDialog
         Me.Logo.ResumeLayout()
 
         logo.UnlockBits(bmpDate)
+        p.Dispose()
+        g.Dispose()
 
     End Sub
 

@@ -273,7 +273,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Returns "" on success, or a message to show. The old file is copied into _exportDirectory as
     ''' AssemblyName_Suffix.xml, overwriting any earlier backup, and then deleted. Until SaveToXml
-    ''' finishes, the backup is the only copy. Only IOException is caught here.
+    ''' finishes, the backup is the only copy. Only IOException and a denied access are caught here.
     ''' </summary>
     Private Function SaveSettingsFile() As String
         If Not EnsureDirectoryExists(_exportDirectory) Then
@@ -286,6 +286,8 @@ Partial Public Class MainForm
                 My.Computer.FileSystem.DeleteFile(_defaultSettingsPath)
             End If
         Catch ex As IOException
+            Return ex.Message
+        Catch ex As UnauthorizedAccessException
             Return ex.Message
         End Try
         Return SaveToXml(_defaultSettingsPath)

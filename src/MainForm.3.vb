@@ -74,7 +74,7 @@ Partial Public Class MainForm
         Dim wot As Integer
         Dim kmac As Integer
         ' work starts with one empty element. If the root element has no children, this default
-        ' entry is what gets copied.
+        ' entry is what gets copied on a normal load.
         Dim work(0) As AppEntry
 
         xmlAsign.XmlResolver = Nothing
@@ -344,10 +344,10 @@ Partial Public Class MainForm
             Return False
 
         End Try
-        ' With gad True the applications read are added after the current ones; otherwise the
-        ' current list is replaced.
+        ' With gad True the applications read, if any, are added after the current ones; otherwise
+        ' the current list is replaced.
         If gad = True Then
-            AppendApplications(work, Applications)
+            If apCnt > 0 Then AppendApplications(work, Applications)
         Else
             If Not IsNothing(work) Then CopyApplications(work, Applications)
         End If
@@ -396,8 +396,9 @@ Partial Public Class MainForm
         ' shortcuts and replace keys are added to that entry.
         look2 = CInt(look.Tag)
         ' Only the first application element, Application0, is read from the file; the others are
-        ' ignored.
+        ' ignored. A file without it adds nothing.
         xmlApp = xmlAsign.DocumentElement.Item("Application0")
+        If IsNothing(xmlApp) Then Return False
 
         wot = 0
         ' Starting scnt at the current length appends after the existing shortcuts instead of

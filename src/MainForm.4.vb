@@ -210,11 +210,13 @@ Partial Public Class MainForm
             Dim writer As XmlTextWriter
             Try
                 ' Encoding.UTF8 writes a byte order mark at the start of the file. Creating the
-                ' writer replaces an existing file at that path. An IOException's message is
-                ' returned as the result.
+                ' writer replaces an existing file at that path. The message of an IOException or
+                ' of a denied access is returned as the result.
                 writer = New XmlTextWriter(io, UTF8)
             Catch x As IOException
                 'IOExceptionが発生したときの処理
+                Return x.Message
+            Catch x As UnauthorizedAccessException
                 Return x.Message
             End Try
             'インデントを設定する
@@ -225,11 +227,12 @@ Partial Public Class MainForm
             Try
                 'ドキュメントをxmlファイルに保存する
                 xmlDoc.Save(writer)
-                ' The file is complete only after Close flushes the writer.
-                writer.Close()
             Catch x As XmlException
                 'XmlExceptionが発生したときの処理
                 Return x.Message
+            Finally
+                ' The file is complete only after Close flushes the writer.
+                writer.Close()
             End Try
         Else
             ' This notice is returned instead of an empty string, so callers see it the same way

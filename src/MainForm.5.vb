@@ -209,7 +209,9 @@ Partial Public Class MainForm
 
             index_parent = pp2.Parent.Tag
             ' Level 2 tags are a one-letter prefix followed by the array index; "S12" gives 12.
-            ' The number indexes ShortcutKeys, so macro steps belong to shortcut entries.
+            ' The number indexes ShortcutKeys, so macro steps belong to shortcut entries, and a
+            ' replace key ("R") takes none.
+            If Strings.Left(pp2.Tag.ToString, 1) <> "S" Then Exit Sub
             index1 = CType(Strings.Right(pp2.Tag.ToString, Len(pp2.Tag.ToString) - 1), Integer)
             index2 = 0
 
@@ -384,6 +386,7 @@ Partial Public Class MainForm
 
             Dim pp1 As TreeNode
             pp1 = sgt
+            If Strings.Left(pp1.Tag.ToString, 1) <> "S" Then Exit Sub
             Dim index1, index2 As Integer
             index1 = pp1.Parent.Tag
             index2 = CType(Strings.Right(pp1.Tag.ToString, Len(pp1.Tag.ToString) - 1), Integer)
@@ -620,6 +623,7 @@ Partial Public Class MainForm
 
             Dim pp1 As TreeNode
             pp1 = sgt
+            If Strings.Left(pp1.Tag.ToString, 1) <> "R" Then Exit Sub
             Dim index1, index2 As Integer
             index1 = pp1.Parent.Tag
             index2 = CType(Strings.Right(pp1.Tag.ToString, Len(pp1.Tag.ToString) - 1), Integer)

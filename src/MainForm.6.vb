@@ -552,6 +552,7 @@ Partial Public Class MainForm
                 '選択行のテキストを描く
                 Dim font As Font = e.Node.TreeView.Font
                 e.Graphics.DrawString(e.Node.Text, font, textBrush, textBounds)
+                ActbackBrush.Dispose()
 
                 'アクティブではない場合
             ElseIf AppUtilities.HasFlag(e.State, 16) Then
@@ -564,6 +565,7 @@ Partial Public Class MainForm
                 '選択行のテキストを描く
                 Dim font As Font = e.Node.TreeView.Font
                 e.Graphics.DrawString(e.Node.Text, font, ActTextBrush, textBounds)
+                ActTextBrush.Dispose()
 
             ElseIf AppUtilities.HasFlag(e.State, 256) Then
                 e.DrawDefault = True
@@ -578,6 +580,8 @@ Partial Public Class MainForm
                 '通常時のテキストを描く
                 Dim font As Font = e.Node.TreeView.Font
                 e.Graphics.DrawString(e.Node.Text, font, textBrush, textBounds)
+                textBrush.Dispose()
+                backBrush.Dispose()
             End If
 
             'フォーカスがある場合、フォーカス枠を描く

@@ -517,8 +517,8 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Returns True only if the directory exists after the call. An IOException is shown to the
-    ''' user and returns False; other exceptions propagate to the caller.
+    ''' Returns True only if the directory exists after the call. An IOException or a denied access
+    ''' is shown to the user and returns False; other exceptions propagate to the caller.
     ''' </summary>
     Public Function EnsureDirectoryExists(ByVal strTargetFilePath As String) As Boolean
 
@@ -530,6 +530,9 @@ Partial Public Class MainForm
             DialogHelper.ShowMessage(Me, _
                     ex.Message, _
                     AppUtilities.AppInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        Catch ex As UnauthorizedAccessException
+            DialogHelper.ShowMessage(Me, ex.Message, AppUtilities.AppInfo.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
 

@@ -95,7 +95,21 @@ Public Class EditorTests
                    Form.Button11.PerformClick()
                End Sub)
         ' hotkeys stay ahead of replace keys
-        Assert.Equal("""*.*"" ： ""グローバル設定""" & vbLf & "  C" & vbLf & "  Shift+A → Enter", TreeText())
+        Dim tree As String = """*.*"" ： ""グローバル設定""" & vbLf & "  C" & vbLf & "  Shift+A → Enter"
+        Assert.Equal(tree, TreeText())
+
+        ' a replace key takes no step and no hotkey change, a hotkey no replace-key change
+        Ui.Run(Sub()
+                   Form.RadioButton03.Checked = True
+                   Form.Button08.PerformClick()
+                   Form.ComboBox01.SelectedItem = "F3"
+                   Form.Button06.PerformClick()
+               End Sub)
+        Ui.SelectNode(0, 0)
+        Ui.Run(Sub() Form.Button11.PerformClick())
+        Assert.Equal(tree, TreeText())
+        Ui.Run(Sub() Form.DefaultButton.PerformClick())
+        Assert.Equal(tree, TreeText())
     End Sub
 
     <Fact>
@@ -145,17 +159,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub ShowsErrorsAndHints()
-        ' a step needs a hotkey: under a replace key it fails with the program's message
-        Ui.SelectNode(0)
-        AddReplaceKey("A", "B")
-        Ui.SelectNode(0, 0)
-        Ui.Run(Sub()
-                   Form.RadioButton03.Checked = True
-                   Form.Button08.PerformClick()
-               End Sub, Ui.Ok)
-        Assert.Equal("処理中にエラーが発生しました。", Messages.Last())
-
+    Public Sub ShowsHints()
         Dim hover As MethodInfo = GetType(Control).GetMethod("OnMouseHover", BindingFlags.NonPublic Or BindingFlags.Instance)
         Assert.StartsWith("ファイルから設定をインポートします。", OnUi(Function()
                                                                     hover.Invoke(Form.Button01, New Object() {EventArgs.Empty})

@@ -220,6 +220,8 @@ Public Class FileTests
         Dim notNumber As String = TempFile("nan")
         File.WriteAllText(notNumber, "<KeyboardButler><Application0><FileName>x.exe</FileName><ShortcutKey>" &
             "<ShortcutKey0><SCK0_Key>66</SCK0_Key></ShortcutKey0><ShortcutKey1><SCK1_Key>C</SCK1_Key></ShortcutKey1></ShortcutKey></Application0></KeyboardButler>")
+        Dim empty As String = TempFile("empty")
+        File.WriteAllText(empty, "<KeyboardButler />")
         AddApp("a.exe")
         AddHotkey("A")
         Dim tree As String = TreeText()
@@ -231,8 +233,11 @@ Public Class FileTests
         Ui.Run(Sub() Form.Button02.PerformClick(), Ui.Ok)
         Assert.Equal(3, Messages.Count)
         Assert.All(Messages, Sub(m) Assert.StartsWith("ファイルのデータ形式が不正です。", m))
-        ' XML but not the format: 入力 changes nothing, without a message; 再表示 shows the settings kept
+        ' XML but not the format: 入力, and 統合 of a file without Application0, change nothing,
+        ' without a message; 再表示 shows the settings kept
         Import("追加モード", notNumber)
+        Ui.SelectNode(1)
+        Ui.Run(Sub() Form.ResetButton.PerformClick(), Ui.PickFile(empty))
         Ui.Run(Sub() Form.DefaultButton.PerformClick())
         Assert.Equal(tree, TreeText())
         Assert.Equal(3, Messages.Count)

@@ -29,7 +29,7 @@ Public NotInheritable Class AboutDialog
         Me.Close()
     End Sub
 
-    Private Sub Version1_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub AboutDialog_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         Dim logo As Bitmap = My.Resources.LOGO_V1
         Dim bmp As Bitmap = My.Resources.LOGO_V1

@@ -13,28 +13,28 @@ Partial Public Class MainForm
 
     Friend WithEvents NumberBox As NumericUpDown
     Friend WithEvents StatusLabel As Label
-    Friend WithEvents ApplyButton As Button
-    Friend Shadows WithEvents CancelButton As Button
+    Friend WithEvents UpButton As Button
+    Friend WithEvents DownButton As Button
     Friend WithEvents SnapEnabledBox As CheckBox
-    Friend WithEvents SaveButton As Button
+    Friend WithEvents AppFileButton As Button
     Friend WithEvents TrayMenu As ContextMenuStrip
     Friend WithEvents ShowMenuItem As ToolStripMenuItem
     Friend WithEvents ExitMenuItem As ToolStripMenuItem
     Friend WithEvents TrayMenuSeparator1 As ToolStripSeparator
     Friend WithEvents ChangeEnabledBox As CheckBox
     Friend WithEvents NumClockBox As CheckBox
-    Friend Shadows WithEvents HelpButton As Button
+    Friend WithEvents DeleteButton As Button
     Friend WithEvents DefaultButton As Button
     Friend WithEvents PathTextBox As TextBox
     Friend WithEvents BrowseButton As Button
-    Friend WithEvents ResetButton As Button
-    Friend WithEvents ClearButton As Button
+    Friend WithEvents MergeButton As Button
+    Friend WithEvents CopyButton As Button
     Friend WithEvents CloseButton As Button
     Friend WithEvents HintLabel As Label
     Friend WithEvents WindowSnapMenuItem As ToolStripMenuItem
     Friend WithEvents WindowSpreadMenuItem As ToolStripMenuItem
     Friend WithEvents TrayMenuSeparator2 As ToolStripSeparator
-    Friend WithEvents SettingsMenuItem As ToolStripMenuItem
+    Friend WithEvents NumClockMenuItem As ToolStripMenuItem
     Friend WithEvents TrayMenuSeparator3 As ToolStripSeparator
     Friend WithEvents SuspendMenuItem As ToolStripMenuItem
     Friend WithEvents TrayMenuSeparator4 As ToolStripSeparator
@@ -52,8 +52,8 @@ Partial Public Class MainForm
     ''' </summary>
     Private Shared _keyboardHookDelegate As NativeMethods.HookProcedure = New NativeMethods.HookProcedure(AddressOf LowLevelKeyboardProc) 'KeyboardHookで呼ばれるコールバック
     Private Shared _keyboardHookHandle As IntPtr = IntPtr.Zero                                                                          'KeyboardHook用
-    Private Shared _keyboardHookProc As NativeMethods.HookProcedure = New NativeMethods.HookProcedure(AddressOf WindowChangeHookProc)
-    Private Shared _keyboardHookHandle2 As IntPtr = IntPtr.Zero
+    Private Shared _windowChangeHookDelegate As NativeMethods.HookProcedure = New NativeMethods.HookProcedure(AddressOf WindowChangeHookProc)
+    Private Shared _windowChangeHookHandle As IntPtr = IntPtr.Zero
     Private Shared _cursorHookDelegate As NativeMethods.HookProcedure = New NativeMethods.HookProcedure(AddressOf CursorPositionHookProc)
     Private Shared _cursorHookHandle As IntPtr = IntPtr.Zero
 
@@ -204,15 +204,15 @@ Partial Public Class MainForm
         If _keyboardHookHandle <> IntPtr.Zero Then Exit Sub
         InitializeSingleInstance()
         Dim baseName As String = Path.ChangeExtension(Assembly.GetExecutingAssembly.Location, Nothing)
-        _fifthText = baseName & ".ini"
+        _iniFilePath = baseName & ".ini"
         _defaultSettingsPath = baseName & ".xml"
         _exportDirectory = Path.Combine(Path.GetDirectoryName(baseName), "Backup")
 
-        LoadSettings(_fifthText)
-        SetTreeChecked(_isWaiting)
-        SetDetailsChecked(_isCapturing)
-        SetHotkeyChecked(_isDirty)
-        SetIconChecked(_isClosing)
+        LoadSettings(_iniFilePath)
+        SetWindowSnapChecked(_windowSnapEnabled)
+        SetWindowSpreadChecked(_windowSpreadEnabled)
+        SetNumClockChecked(_numClockEnabled)
+        SetSuspendChecked(_suspended)
         UpdateOperationModeChecks()
 
         For Each combo As ComboBox In New ComboBox() {ComboBox01, ComboBox02, ComboBox04, ComboBox05}
@@ -247,7 +247,7 @@ Partial Public Class MainForm
     ''' Closing is never cancelled. A failed save only shows an error, and the hook removal, atom
     ''' deletion and profile save still run.
     ''' </summary>
-    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub OnMainFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Mono's Application.Exit below raises FormClosing again for every open form, this one too.
         Static closing As Boolean
         If closing Then Exit Sub
@@ -264,9 +264,9 @@ Partial Public Class MainForm
 
         NativeMethods.UnhookWindowsHookEx(_keyboardHookHandle)                'KeyboardHook停止
         NativeMethods.GlobalDeleteAtom(CShort(NativeMethods.HotKeyId.ToInt32())) 'HotKeyAtom削除
-        SetTreeChecked(False)
-        SetDetailsChecked(False)
-        SaveSettings(_fifthText)
+        SetWindowSnapChecked(False)
+        SetWindowSpreadChecked(False)
+        SaveSettings(_iniFilePath)
         System.Windows.Forms.Application.Exit()
     End Sub
 
@@ -297,7 +297,7 @@ Partial Public Class MainForm
     ''' A single click starts BlinkTimer. A double click that follows stops the timer before it
     ''' fires, so the single-click action runs only when no double click comes after it.
     ''' </summary>
-    Private Sub OnTrayMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TrayIcon.MouseClick
+    Private Sub OnTrayMouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TrayIcon.MouseClick
         If e.Button = MouseButtons.Left Then
             BlinkTimer.Enabled = True
         Else
@@ -305,7 +305,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub OnTrayMouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TrayIcon.MouseDoubleClick
+    Private Sub OnTrayMouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TrayIcon.MouseDoubleClick
         If e.Button = MouseButtons.Left Then
             BlinkTimer.Enabled = False
             Me.Visible = Not Me.Visible
@@ -322,8 +322,8 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub OnBlinkTimerElapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles BlinkTimer.Elapsed
         BlinkTimer.Enabled = False
-        _isClosing = Not _isClosing
-        SetIconChecked(_isClosing)
+        _suspended = Not _suspended
+        SetSuspendChecked(_suspended)
     End Sub
 
     Private Sub ShowFromMenu(ByVal sender As Object, ByVal e As EventArgs) Handles ShowMenuItem.Click
@@ -397,10 +397,10 @@ Partial Public Class MainForm
                 My.Forms.MainForm.TextBox01.Text = procPath
                 Return NativeMethods.HookHandled
             Else
-                Return NativeMethods.CallNextHookEx(_keyboardHookHandle2, nCode, wParam, lParam)
+                Return NativeMethods.CallNextHookEx(_windowChangeHookHandle, nCode, wParam, lParam)
             End If
         Catch ex As Exception
-            Return NativeMethods.CallNextHookEx(_keyboardHookHandle2, nCode, wParam, lParam)
+            Return NativeMethods.CallNextHookEx(_windowChangeHookHandle, nCode, wParam, lParam)
         End Try
     End Function
     ''' <summary>
@@ -428,14 +428,14 @@ Partial Public Class MainForm
     ''' Settings are read from the KeyboardButler section. Any nonzero integer counts as true.
     ''' </summary>
     Private Sub LoadSettings(ByVal iniFilePath As String)
-        _isWaiting = AppUtilities.GetPrivateProfileInt("KeyboardButler", "WindowSnap", 0, iniFilePath) <> 0
-        _isCapturing = AppUtilities.GetPrivateProfileInt("KeyboardButler", "WindowChange", 0, iniFilePath) <> 0
-        _isDirty = AppUtilities.GetPrivateProfileInt("KeyboardButler", "NumClock", 0, iniFilePath) <> 0
-        _isClosing = AppUtilities.GetPrivateProfileInt("KeyboardButler", "KbbSwitch", 0, iniFilePath) <> 0
+        _windowSnapEnabled = AppUtilities.GetPrivateProfileInt("KeyboardButler", "WindowSnap", 0, iniFilePath) <> 0
+        _windowSpreadEnabled = AppUtilities.GetPrivateProfileInt("KeyboardButler", "WindowChange", 0, iniFilePath) <> 0
+        _numClockEnabled = AppUtilities.GetPrivateProfileInt("KeyboardButler", "NumClock", 0, iniFilePath) <> 0
+        _suspended = AppUtilities.GetPrivateProfileInt("KeyboardButler", "KbbSwitch", 0, iniFilePath) <> 0
         Try
-            PrimaryMode = CType(AppUtilities.GetPrivateProfileInt("KeyboardButler", "SnapFuncKey", CType(Global.App.Input.ModifierKeys.Win, UInteger), iniFilePath), Global.App.Input.ModifierKeys)
+            SnapFuncKey = CType(AppUtilities.GetPrivateProfileInt("KeyboardButler", "SnapFuncKey", CType(Global.App.Input.ModifierKeys.Win, UInteger), iniFilePath), Global.App.Input.ModifierKeys)
         Catch ex As Exception
-            PrimaryMode = Global.App.Input.ModifierKeys.Win
+            SnapFuncKey = Global.App.Input.ModifierKeys.Win
         End Try
         Try
             ChangeFuncKey = CType(AppUtilities.GetPrivateProfileInt("KeyboardButler", "ChangeFuncKey", CType(Global.App.Input.ModifierKeys.Alt, UInteger), iniFilePath), Global.App.Input.ModifierKeys)
@@ -445,9 +445,9 @@ Partial Public Class MainForm
         Try
             ' The Byte conversion throws OverflowException for values above 255, and the catch
             ' falls back to &HF0. For example, SwitchKeyCode=300 gives &HF0.
-            DefaultAlpha = CType(AppUtilities.GetPrivateProfileInt("KeyboardButler", "SwitchKeyCode", &HF0, iniFilePath), Byte)
+            SwitchKeyCode = CType(AppUtilities.GetPrivateProfileInt("KeyboardButler", "SwitchKeyCode", &HF0, iniFilePath), Byte)
         Catch ex As Exception
-            DefaultAlpha = &HF0
+            SwitchKeyCode = &HF0
         End Try
         Try
             _defaultKeyName = AppUtilities.ReadProfileString("KeyboardButler", "SwitchKeyName", "CapsLk", iniFilePath)
@@ -456,57 +456,57 @@ Partial Public Class MainForm
         End Try
         ' Operation mode 0 is allowed only when running as administrator. The default and the
         ' fallback are 0 for an administrator and 2 otherwise.
-        ShowTips = AppUtilities.IsAdministrator()
+        IsAdmin = AppUtilities.IsAdministrator()
         Try
-            If ShowTips Then
+            If IsAdmin Then
                 DisplayMode = CType(AppUtilities.GetPrivateProfileInt("KeyboardButler", "OperationMode", 0, iniFilePath), Byte)
             Else
                 DisplayMode = CType(AppUtilities.GetPrivateProfileInt("KeyboardButler", "OperationMode", 2, iniFilePath), Byte)
             End If
         Catch ex As Exception
-            If ShowTips Then
+            If IsAdmin Then
                 DisplayMode = 0
             Else
                 DisplayMode = 2
             End If
         End Try
         'MultiAdminModeはKbbプロセスを管理者として実行した場合のみ有効
-        OperationMode0MenuItem.Enabled = ShowTips
+        OperationMode0MenuItem.Enabled = IsAdmin
         ' Mode 0 without administrator rights and any value outside 0–2 are replaced by the
         ' default for the current rights.
         Select Case DisplayMode
             Case 0
-                If Not ShowTips Then
+                If Not IsAdmin Then
                     DisplayMode = 2
                 End If
             Case 1
             Case 2
 
             Case Else
-                If ShowTips Then
+                If IsAdmin Then
                     DisplayMode = 0
                 Else
                     DisplayMode = 2
                 End If
         End Select
         ' ModifierKeys.Last is not a usable key, so it is replaced by the default.
-        If PrimaryMode = Global.App.Input.ModifierKeys.Last Then
-            PrimaryMode = Global.App.Input.ModifierKeys.Win
+        If SnapFuncKey = Global.App.Input.ModifierKeys.Last Then
+            SnapFuncKey = Global.App.Input.ModifierKeys.Win
         End If
         If ChangeFuncKey = Global.App.Input.ModifierKeys.Last Then
             ChangeFuncKey = Global.App.Input.ModifierKeys.Alt
         End If
         ' A key code of 0 is treated as unset.
-        If DefaultAlpha = 0 Then
-            DefaultAlpha = &HF0
+        If SwitchKeyCode = 0 Then
+            SwitchKeyCode = &HF0
         End If
         ' The two functions may not share a modifier. If they match, both reset to the Win/Alt
         ' pair rather than changing only one.
-        If PrimaryMode = ChangeFuncKey Then
-            PrimaryMode = Global.App.Input.ModifierKeys.Win
+        If SnapFuncKey = ChangeFuncKey Then
+            SnapFuncKey = Global.App.Input.ModifierKeys.Win
             ChangeFuncKey = Global.App.Input.ModifierKeys.Alt
         End If
-        WindowSnapMenuItem.Text = "ウィンドウスナップ(" & ModifierToText(PrimaryMode) & "+方向キー)..."
+        WindowSnapMenuItem.Text = "ウィンドウスナップ(" & ModifierToText(SnapFuncKey) & "+方向キー)..."
         WindowSpreadMenuItem.Text = "ウィンドウスプレッド(" & ModifierToText(ChangeFuncKey) & "+方向キー)..."
         SuspendMenuItem.Text = "一時停止(&S)(Win+" & _defaultKeyName & "キー)..."
         Dim strFileName As String = Assembly.GetExecutingAssembly.Location
@@ -537,7 +537,7 @@ Partial Public Class MainForm
                 OperationMode1MenuItem.Checked = False
                 OperationMode2MenuItem.Checked = True
             Case Else
-                If ShowTips Then
+                If IsAdmin Then
                     DisplayMode = 0
                     OperationMode0MenuItem.Checked = True
                     OperationMode1MenuItem.Checked = False

@@ -39,17 +39,17 @@ Partial Public Class MainForm
 
         ' CInt(True) is -1 in Visual Basic, so Math.Abs turns each flag into 1 and False into 0.
         ' The INI file then holds only 0 or 1 for these switches.
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "WindowSnap", Math.Abs(CInt(_isWaiting)).ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "WindowChange", Math.Abs(CInt(_isCapturing)).ToString, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "WindowSnap", Math.Abs(CInt(_windowSnapEnabled)).ToString, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "WindowChange", Math.Abs(CInt(_windowSpreadEnabled)).ToString, ileName)
         ' The operation mode is written as its numeric byte value.
         AppUtilities.WritePrivateProfileString("KeyboardButler", "OperationMode", DisplayMode.ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "NumClock", Math.Abs(CInt(_isDirty)).ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "KbbSwitch", Math.Abs(CInt(_isClosing)).ToString, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "NumClock", Math.Abs(CInt(_numClockEnabled)).ToString, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "KbbSwitch", Math.Abs(CInt(_suspended)).ToString, ileName)
         ' Modifier keys are written as their integer flag value. With the values used in
         ' ModifierToText, Ctrl+Shift is written as 6.
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "SnapFuncKey", CInt(PrimaryMode).ToString, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "SnapFuncKey", CInt(SnapFuncKey).ToString, ileName)
         AppUtilities.WritePrivateProfileString("KeyboardButler", "ChangeFuncKey", CInt(ChangeFuncKey).ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyCode", DefaultAlpha.ToString, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyCode", SwitchKeyCode.ToString, ileName)
         AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyName", _defaultKeyName, ileName)
 
     End Sub

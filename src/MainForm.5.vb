@@ -6,7 +6,7 @@ Partial Public Class MainForm
     ''' Adds a shortcut key entry to the application owning the selected node, builds its node from
     ''' the shortcut inputs and selects it.
     ''' </summary>
-    Private Sub AddKeyStrokeNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button07.Click
+    Private Sub AddHotkey(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button07.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -53,7 +53,7 @@ Partial Public Class MainForm
             Applications(index1).ShortcutKeys(index2).Repeat = Me.CheckBox10.Checked
             ' Modifier checkboxes add fixed bit weights: CheckBox03 = 1, CheckBox04 = 2,
             ' CheckBox02 = 4, CheckBox11 = 8, SnapEnabledBox = 16. CheckBox04 with SnapEnabledBox
-            ' gives 18. UpdateKeyStrokeNode uses the same weights, so both must change together.
+            ' gives 18. UpdateHotkey uses the same weights, so both must change together.
             Applications(index1).ShortcutKeys(index2).Modifiers = 0
             If Me.CheckBox04.Checked Then Applications(index1).ShortcutKeys(index2).Modifiers += 2
             If Me.CheckBox03.Checked Then Applications(index1).ShortcutKeys(index2).Modifiers += 1
@@ -89,7 +89,7 @@ Partial Public Class MainForm
     ''' Adds a key replacement entry to the application owning the selected node and selects the new
     ''' node.
     ''' </summary>
-    Private Sub AddKeyChordNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button12.Click
+    Private Sub AddReplaceKey(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button12.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -128,7 +128,7 @@ Partial Public Class MainForm
             Applications(index1).ReplaceKeys(index2).TargetKey = AppUtilities.KeyTable.Codes.ElementAt(Me.ComboBox05.SelectedIndex)
             Applications(index1).ReplaceKeys(index2).Repeat = Me.CheckBox19.Checked
             ' These are the same weights as for shortcuts, read from CheckBox15 = 1, CheckBox16 =
-            ' 2, CheckBox14 = 4, CheckBox13 = 8 and CheckBox20 = 16. UpdateKeyChordNode repeats
+            ' 2, CheckBox14 = 4, CheckBox13 = 8 and CheckBox20 = 16. UpdateReplaceKey repeats
             ' them.
             Applications(index1).ReplaceKeys(index2).Modifiers = 0
             If Me.CheckBox16.Checked Then Applications(index1).ReplaceKeys(index2).Modifiers += 2
@@ -374,7 +374,7 @@ Partial Public Class MainForm
     ''' Rewrites the selected shortcut in place. The index comes from the node tag, so the array is
     ''' not resized and the node keeps its position.
     ''' </summary>
-    Private Sub UpdateKeyStrokeNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button06.Click
+    Private Sub UpdateHotkey(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button06.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -609,9 +609,9 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Rewrites the selected replacement in place with the same checks and bit weights as
-    ''' AddKeyChordNode.
+    ''' AddReplaceKey.
     ''' </summary>
-    Private Sub UpdateKeyChordNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button11.Click
+    Private Sub UpdateReplaceKey(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button11.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)
@@ -652,7 +652,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Removal is handed off by tree level. The root and any level below 3 are ignored.
     ''' </summary>
-    Private Sub DeleteSelectedItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpButton.Click
+    Private Sub DeleteSelectedItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
         Try
             Dim sgt As TreeNode
             sgt = ResolveTreeNode(Me.NavigationTree.SelectedNode)

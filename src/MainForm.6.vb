@@ -244,7 +244,7 @@ Partial Public Class MainForm
                     CopyKeyStroke(Applications(pIndex).ShortcutKeys(i).Steps(j), NewStrokes(cnt))
 
                     'ノードオブジェクトを作成（更新）
-                    CreateObj_ActionNode(ptmpNode.Nodes.Item(cnt), NewStrokes(cnt), cnt)
+                    SetKeyStrokeNode(ptmpNode.Nodes.Item(cnt), NewStrokes(cnt), cnt)
 
                     cnt = cnt + 1
                 End If
@@ -269,7 +269,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' キーイベント>キー設定（コピー）
     ''' </summary>
-    Private Sub OnDeleteClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
+    Private Sub OnCopyClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyButton.Click
         Try
             Dim Select_Node As TreeNode = ResolveTreeNode(NavigationTree.SelectedNode)
 
@@ -285,7 +285,7 @@ Partial Public Class MainForm
                 Case 2
                     DuplicateEntry()
                 Case 3
-                    AddSubEntry()
+                    DuplicateSubEntry()
             End Select
 
         Catch ex As Exception
@@ -465,7 +465,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' 設定（コンボ候補選択）をコピー
     ''' </summary>
-    Private Sub AddSubEntry()
+    Private Sub DuplicateSubEntry()
         Try
             Dim Select_Node As TreeNode = ResolveTreeNode(NavigationTree.SelectedNode)
             If IsNothing(Select_Node) Then Exit Sub
@@ -501,7 +501,7 @@ Partial Public Class MainForm
                 Dim NewNode As TreeNode = ptmpNode.Nodes.Add("")
 
                 'ノードオブジェクトを作成（更新）
-                CreateObj_ActionNode(NewNode, _
+                SetKeyStrokeNode(NewNode, _
                                      Applications(pIndex).ShortcutKeys(i).Steps(MaxAllAction), _
                                      MaxAllAction)
 
@@ -627,7 +627,7 @@ Partial Public Class MainForm
     ''' </summary>
     ''' <param name="sender">選択されたコンボボックス</param>
     ''' <param name="e">選択</param>
-    Private Sub OnFirstKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox04.SelectedIndexChanged
+    Private Sub OnPhysicalKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox04.SelectedIndexChanged
         ' When the chosen key is itself a modifier, the other modifier boxes are disabled and
         ' cleared, and CheckBox20 is forced on.
         Select Case CType(sender, ComboBox).SelectedItem.ToString
@@ -652,7 +652,7 @@ Partial Public Class MainForm
 
                 ' CheckBox20 is cleared only when leaving a modifier key, since that is when it
                 ' was forced on. In every other case the user's own choice stays.
-                Select Case _previousFirstKey
+                Select Case _previousPhysicalKey
                     Case "LCtrl", "LMenu", "LShift", "LWin", "RCtrl", "RMenu", "RShift", "RWin"
                         CheckBox20.Checked = False
                 End Select
@@ -660,7 +660,7 @@ Partial Public Class MainForm
 
         ' The current choice is remembered so the next change can tell whether it leaves a
         ' modifier key.
-        _previousFirstKey = CType(sender, ComboBox).SelectedItem.ToString
+        _previousPhysicalKey = CType(sender, ComboBox).SelectedItem.ToString
     End Sub
 
     ''' <summary>
@@ -668,7 +668,7 @@ Partial Public Class MainForm
     ''' </summary>
     ''' <param name="sender">選択されたコンボボックス</param>
     ''' <param name="e">選択</param>
-    Private Sub OnSecondKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox01.SelectedIndexChanged
+    Private Sub OnHotkeyKeyChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox01.SelectedIndexChanged
         Select Case CType(sender, ComboBox).SelectedItem.ToString
 
             Case "LCtrl", "LMenu", "LShift", "LWin", "RCtrl", "RMenu", "RShift", "RWin"
@@ -690,15 +690,15 @@ Partial Public Class MainForm
                 CheckBox11.Enabled = True
                 SnapEnabledBox.Enabled = True
 
-                ' _firstText holds this combo's previous choice and plays the same part as
-                ' _previousFirstKey does above.
-                Select Case _firstText
+                ' _previousHotkeyKey holds this combo's previous choice and plays the same part as
+                ' _previousPhysicalKey does above.
+                Select Case _previousHotkeyKey
                     Case "LCtrl", "LMenu", "LShift", "LWin", "RCtrl", "RMenu", "RShift", "RWin"
                         SnapEnabledBox.Checked = False
                 End Select
         End Select
 
-        _firstText = CType(sender, ComboBox).SelectedItem.ToString
+        _previousHotkeyKey = CType(sender, ComboBox).SelectedItem.ToString
     End Sub
 #End Region
 
@@ -706,7 +706,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' 登録ファイルを検索
     ''' </summary>
-    Private Sub BrowseExecutable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
+    Private Sub BrowseExecutable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AppFileButton.Click
         Dim ret As DialogResult
         Dim s As New OpenFileDialog()
 
@@ -732,7 +732,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' キーイベント>キー設定（移動（上へ））
     ''' </summary>
-    Private Sub MoveNodeUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
+    Private Sub MoveNodeUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpButton.Click
         Try
             Dim Select_Node As TreeNode = ResolveTreeNode(NavigationTree.SelectedNode)
 

@@ -9,7 +9,7 @@ Partial Public Class MainForm
     ''' order is priority order, so a move changes which entry wins. Only the data behind the two
     ''' nodes is swapped; the nodes stay put, and the selection follows the data to Index + 1.
     ''' </summary>
-    Private Sub MoveSelectedNodeDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub MoveSelectedNodeDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownButton.Click
 
         Try
             Dim ModifyTargetNode As TreeNode = ResolveTreeNode(NavigationTree.SelectedNode)
@@ -286,8 +286,8 @@ Partial Public Class MainForm
             CopyKeyStroke(Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(FromNo), FromStroke)
             CopyKeyStroke(ToStroke, Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(FromNo))
             CopyKeyStroke(FromStroke, Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(ToNo))
-            CreateObj_ActionNode(TargetNode.Parent.Nodes(FromIndex), Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(FromNo), FromNo)
-            CreateObj_ActionNode(TargetNode.Parent.Nodes(ToIndex), Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(ToNo), ToNo)
+            SetKeyStrokeNode(TargetNode.Parent.Nodes(FromIndex), Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(FromNo), FromNo)
+            SetKeyStrokeNode(TargetNode.Parent.Nodes(ToIndex), Me.Applications(AppIndex).ShortcutKeys(KeyIndex).Steps(ToNo), ToNo)
             Me.NavigationTree.EndUpdate()
 
         Catch ex As Exception
@@ -454,7 +454,7 @@ Partial Public Class MainForm
     ''' happens when no node is selected. According to the export help text, the selected-only
     ''' export writes the format this reads.
     ''' </summary>
-    Private Sub ImportSelectedSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
+    Private Sub ImportSelectedSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MergeButton.Click
         Dim SelectedAPPNd As TreeNode = ResolveTreeNode(Me.NavigationTree.SelectedNode)
         If Not IsNothing(SelectedAPPNd) Then
             If SelectedAPPNd.Level <> 1 Then
@@ -600,25 +600,25 @@ Partial Public Class MainForm
     ''' other hook before this one is set. Setting Checked to False on a box that is already
     ''' unchecked raises no event.
     ''' </summary>
-    Private Sub ToggleKeyboardHook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeEnabledBox.CheckedChanged
+    Private Sub ToggleWindowChangeHook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeEnabledBox.CheckedChanged
 
         Dim CheckedState As Boolean = DirectCast(sender, CheckBox).Checked
         If Not CheckedState Then
-            NativeMethods.UnhookWindowsHookEx(_keyboardHookHandle2)
+            NativeMethods.UnhookWindowsHookEx(_windowChangeHookHandle)
         ElseIf CheckedState = True Then
             ' ホットキー側がONになっている場合は、強制的に解除
             NumClockBox.Checked = False
             ' A thread id of 0 makes the hook apply to all threads on the desktop, using the
             ' module handle of this process's main module. Both hooks pass hook type 13.
-            _keyboardHookHandle2 = NativeMethods.SetWindowsHookEx(13, _
-                                            _keyboardHookProc, _
+            _windowChangeHookHandle = NativeMethods.SetWindowsHookEx(13, _
+                                            _windowChangeHookDelegate, _
                                             NativeMethods.GetModuleHandle(Process.GetCurrentProcess().MainModule.ModuleName), _
                                             0)
 
         End If
     End Sub
 
-    Private Sub ToggleMouseHook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumClockBox.CheckedChanged
+    Private Sub ToggleCursorHook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumClockBox.CheckedChanged
 
         Dim MousePointerXMax As Integer
         MousePointerXMax = _
@@ -645,7 +645,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub ApplySettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultButton.Click
+    Private Sub RefreshTree(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultButton.Click
         RefreshStorage()
     End Sub
 
@@ -653,7 +653,7 @@ Partial Public Class MainForm
     ''' Checking AdditionalKey disables the four individual checkboxes. Their Checked values are
     ''' left unchanged.
     ''' </summary>
-    Private Sub SetAdvancedOptionsEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox20.CheckedChanged
+    Private Sub SetReplaceModifiersEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox20.CheckedChanged
         CheckBox16.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox15.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox14.Enabled = Not DirectCast(sender, CheckBox).Checked
@@ -663,14 +663,14 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same rule for AdditionalKey2 and its four checkboxes.
     ''' </summary>
-    Private Sub SetSecondaryOptionsEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SnapEnabledBox.CheckedChanged
+    Private Sub SetHotkeyModifiersEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SnapEnabledBox.CheckedChanged
         CheckBox04.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox03.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox02.Enabled = Not DirectCast(sender, CheckBox).Checked
         CheckBox11.Enabled = Not DirectCast(sender, CheckBox).Checked
     End Sub
 
-    Private Sub ShowOptionsDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
+    Private Sub ShowAboutDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
         My.Forms.AboutDialog.ShowDialog()
     End Sub
 
@@ -828,7 +828,7 @@ Partial Public Class MainForm
             "有効だと完全一致となります。" & vbNewLine
     End Sub
 
-    Private Sub ShowFileDialogHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.MouseHover
+    Private Sub ShowFileDialogHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AppFileButton.MouseHover
         HintLabel.Text = _
             "ファイル選択のダイアログを開きます。" & vbNewLine
     End Sub
@@ -919,7 +919,7 @@ Partial Public Class MainForm
             "サポートしていませんのでご注意ください。" & vbNewLine
     End Sub
 
-    Private Sub ShowResetHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button02.MouseHover
+    Private Sub ShowReloadHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button02.MouseHover
         HintLabel.Text = _
             "現在の設定を初期化した後に、" & vbNewLine & _
             "既定ファイルを読み込みます。" & vbNewLine
@@ -930,7 +930,7 @@ Partial Public Class MainForm
             "現在の設定を既定ファイルに保存します。" & vbNewLine
     End Sub
 
-    Private Sub ShowTreeOrderHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.MouseHover, CancelButton.MouseHover
+    Private Sub ShowTreeOrderHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpButton.MouseHover, DownButton.MouseHover
         HintLabel.Text = _
             "ツリービューの順番を変更します。" & vbNewLine & _
             vbNewLine & _

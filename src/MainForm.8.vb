@@ -52,14 +52,14 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ShowCloneHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.MouseHover
+    Private Sub ShowCloneHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyButton.MouseHover
 
         HintLabel.Text = "選択された項目のクローンを" & vbCrLf &
             "簡単に作成することができます。" & vbCrLf & vbCrLf
 
     End Sub
 
-    Private Sub ShowImportHelp2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.MouseHover
+    Private Sub ShowMergeHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MergeButton.MouseHover
 
         HintLabel.Text = "選択したアプリケーション設定にファイルから" & vbCrLf &
             "データを統合入力することができます。" & vbCrLf &
@@ -102,7 +102,7 @@ Partial Public Class MainForm
     ''' Unlike the other hints, this uses MouseEnter, so the text changes at once instead of after
     ''' the hover delay.
     ''' </summary>
-    Private Sub ShowDeleteHelp2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpButton.MouseEnter
+    Private Sub ShowDeleteHelpOnEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.MouseEnter
 
         HintLabel.Text = "選択された設定を削除します。" & vbCrLf
 
@@ -117,43 +117,43 @@ Partial Public Class MainForm
     '--------------------------------------------------------
     ' メニュー項目クリック時 (オンオフ切り替え)
     '--------------------------------------------------------
-    Private Sub ToggleTree(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WindowSnapMenuItem.Click
+    Private Sub ToggleWindowSnap(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WindowSnapMenuItem.Click
 
         ' オンオフ切り替え
-        _isWaiting = Not _isWaiting
+        _windowSnapEnabled = Not _windowSnapEnabled
         ' The flag is flipped first so the check mark shows the new state.
-        SetTreeChecked(_isWaiting)
+        SetWindowSnapChecked(_windowSnapEnabled)
 
     End Sub
 
-    Private Sub ToggleDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WindowSpreadMenuItem.Click
+    Private Sub ToggleWindowSpread(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WindowSpreadMenuItem.Click
 
         ' オンオフ切り替え
-        _isCapturing = Not _isCapturing
-        SetDetailsChecked(_isCapturing)
+        _windowSpreadEnabled = Not _windowSpreadEnabled
+        SetWindowSpreadChecked(_windowSpreadEnabled)
 
     End Sub
 
-    Private Sub ToggleHotkey(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsMenuItem.Click
+    Private Sub ToggleNumClock(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumClockMenuItem.Click
 
         ' オンオフ切り替え
-        _isDirty = Not _isDirty
-        SetHotkeyChecked(_isDirty)
+        _numClockEnabled = Not _numClockEnabled
+        SetNumClockChecked(_numClockEnabled)
 
     End Sub
 
-    Private Sub ToggleIcon(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SuspendMenuItem.Click
+    Private Sub ToggleSuspend(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SuspendMenuItem.Click
 
         ' オンオフ切り替え
-        _isClosing = Not _isClosing
-        SetIconChecked(_isClosing)
+        _suspended = Not _suspended
+        SetSuspendChecked(_suspended)
 
     End Sub
 
     '--------------------------------------------------------
     ' チェック状態の変更
     '--------------------------------------------------------
-    Private Sub SetTreeChecked(ByVal v As Boolean)
+    Private Sub SetWindowSnapChecked(ByVal v As Boolean)
 
         ' A failure here is ignored but the flag keeps its new value, so flag and check mark can
         ' differ until the next successful set.
@@ -168,7 +168,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub SetDetailsChecked(ByVal v As Boolean)
+    Private Sub SetWindowSpreadChecked(ByVal v As Boolean)
 
         Try
 
@@ -207,12 +207,12 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub SetHotkeyChecked(ByVal v As Boolean)
+    Private Sub SetNumClockChecked(ByVal v As Boolean)
 
         Try
 
             ' チェック状態、変更
-            SettingsMenuItem.Checked = v
+            NumClockMenuItem.Checked = v
 
         Catch ex As Exception
 
@@ -223,7 +223,7 @@ Partial Public Class MainForm
     '--------------------------------------------------------
     ' チェック状態とタスクトレイのアイコンを切り替え
     '--------------------------------------------------------
-    Private Sub SetIconChecked(ByVal v As Boolean)
+    Private Sub SetSuspendChecked(ByVal v As Boolean)
 
         Try
 

@@ -16,7 +16,7 @@ Partial Class MainForm
         Me.WindowSpreadMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.TrayMenuSeparator2 = New System.Windows.Forms.ToolStripSeparator
         Me.TrayMenuSeparator3 = New System.Windows.Forms.ToolStripSeparator
-        Me.SettingsMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.NumClockMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.TrayMenuSeparator4 = New System.Windows.Forms.ToolStripSeparator
         Me.SuspendMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.TrayMenuSeparator5 = New System.Windows.Forms.ToolStripSeparator
@@ -29,7 +29,7 @@ Partial Class MainForm
         Me.Button05 = New System.Windows.Forms.Button
         Me.GroupBox01 = New System.Windows.Forms.GroupBox
         Me.ChangeEnabledBox = New System.Windows.Forms.CheckBox
-        Me.SaveButton = New System.Windows.Forms.Button
+        Me.AppFileButton = New System.Windows.Forms.Button
         Me.CheckBox01 = New System.Windows.Forms.CheckBox
         Me.Label01 = New System.Windows.Forms.Label
         Me.Label02 = New System.Windows.Forms.Label
@@ -98,14 +98,14 @@ Partial Class MainForm
         Me.Button11 = New System.Windows.Forms.Button
         Me.CheckBox16 = New System.Windows.Forms.CheckBox
         Me.Button12 = New System.Windows.Forms.Button
-        Me.ApplyButton = New System.Windows.Forms.Button
-        Me.CancelButton = New System.Windows.Forms.Button
-        Me.HelpButton = New System.Windows.Forms.Button
+        Me.UpButton = New System.Windows.Forms.Button
+        Me.DownButton = New System.Windows.Forms.Button
+        Me.DeleteButton = New System.Windows.Forms.Button
         Me.DefaultButton = New System.Windows.Forms.Button
         Me.PathTextBox = New System.Windows.Forms.TextBox
         Me.BrowseButton = New System.Windows.Forms.Button
-        Me.ResetButton = New System.Windows.Forms.Button
-        Me.ClearButton = New System.Windows.Forms.Button
+        Me.MergeButton = New System.Windows.Forms.Button
+        Me.CopyButton = New System.Windows.Forms.Button
         Me.CloseButton = New System.Windows.Forms.Button
         Me.HintLabel = New System.Windows.Forms.Label
         Me.BlinkTimer = New System.Timers.Timer
@@ -133,7 +133,7 @@ Partial Class MainForm
         '
         'TrayMenu
         '
-        Me.TrayMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShowMenuItem, Me.TrayMenuSeparator1, Me.WindowSnapMenuItem, Me.WindowSpreadMenuItem, Me.TrayMenuSeparator2, Me.HeaderMenuItem, Me.TrayMenuSeparator3, Me.SettingsMenuItem, Me.TrayMenuSeparator4, Me.SuspendMenuItem, Me.TrayMenuSeparator5, Me.ExitMenuItem})
+        Me.TrayMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShowMenuItem, Me.TrayMenuSeparator1, Me.WindowSnapMenuItem, Me.WindowSpreadMenuItem, Me.TrayMenuSeparator2, Me.HeaderMenuItem, Me.TrayMenuSeparator3, Me.NumClockMenuItem, Me.TrayMenuSeparator4, Me.SuspendMenuItem, Me.TrayMenuSeparator5, Me.ExitMenuItem})
         Me.TrayMenu.Name = "RightMenu"
         Me.TrayMenu.Size = New System.Drawing.Size(232, 210)
         '
@@ -172,11 +172,11 @@ Partial Class MainForm
         Me.TrayMenuSeparator3.Name = "Separator3"
         Me.TrayMenuSeparator3.Size = New System.Drawing.Size(228, 6)
         '
-        'SettingsMenuItem
+        'NumClockMenuItem
         '
-        Me.SettingsMenuItem.Name = "NumCLK"
-        Me.SettingsMenuItem.Size = New System.Drawing.Size(231, 22)
-        Me.SettingsMenuItem.Text = "Num cLocK(NumLKキー)..."
+        Me.NumClockMenuItem.Name = "NumCLK"
+        Me.NumClockMenuItem.Size = New System.Drawing.Size(231, 22)
+        Me.NumClockMenuItem.Text = "Num cLocK(NumLKキー)..."
         '
         'TrayMenuSeparator4
         '
@@ -269,7 +269,7 @@ Partial Class MainForm
         'GroupBox01
         '
         Me.GroupBox01.Controls.Add(Me.ChangeEnabledBox)
-        Me.GroupBox01.Controls.Add(Me.SaveButton)
+        Me.GroupBox01.Controls.Add(Me.AppFileButton)
         Me.GroupBox01.Controls.Add(Me.CheckBox01)
         Me.GroupBox01.Controls.Add(Me.Label01)
         Me.GroupBox01.Controls.Add(Me.Label02)
@@ -299,16 +299,16 @@ Partial Class MainForm
         Me.ChangeEnabledBox.Text = "取得モード"
         Me.ChangeEnabledBox.UseVisualStyleBackColor = True
         '
-        'SaveButton
+        'AppFileButton
         '
-        Me.SaveButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.SaveButton.Location = New System.Drawing.Point(264, 18)
-        Me.SaveButton.Name = "AppFile"
-        Me.SaveButton.Size = New System.Drawing.Size(20, 19)
-        Me.SaveButton.TabIndex = 12
-        Me.SaveButton.TabStop = False
-        Me.SaveButton.Text = "-"
-        Me.SaveButton.UseVisualStyleBackColor = True
+        Me.AppFileButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.AppFileButton.Location = New System.Drawing.Point(264, 18)
+        Me.AppFileButton.Name = "AppFile"
+        Me.AppFileButton.Size = New System.Drawing.Size(20, 19)
+        Me.AppFileButton.TabIndex = 12
+        Me.AppFileButton.TabStop = False
+        Me.AppFileButton.Text = "-"
+        Me.AppFileButton.UseVisualStyleBackColor = True
         '
         'CheckBox01
         '
@@ -1111,39 +1111,39 @@ Partial Class MainForm
         Me.Button12.Text = "追加"
         Me.Button12.UseVisualStyleBackColor = True
         '
-        'ApplyButton
+        'UpButton
         '
-        Me.ApplyButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.ApplyButton.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.ApplyButton.ForeColor = System.Drawing.Color.DarkGreen
-        Me.ApplyButton.Location = New System.Drawing.Point(209, 303)
-        Me.ApplyButton.Name = "Up"
-        Me.ApplyButton.Size = New System.Drawing.Size(40, 38)
-        Me.ApplyButton.TabIndex = 8
-        Me.ApplyButton.Text = "↑"
-        Me.ApplyButton.UseVisualStyleBackColor = True
+        Me.UpButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.UpButton.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.UpButton.ForeColor = System.Drawing.Color.DarkGreen
+        Me.UpButton.Location = New System.Drawing.Point(209, 303)
+        Me.UpButton.Name = "Up"
+        Me.UpButton.Size = New System.Drawing.Size(40, 38)
+        Me.UpButton.TabIndex = 8
+        Me.UpButton.Text = "↑"
+        Me.UpButton.UseVisualStyleBackColor = True
         '
-        'CancelButton
+        'DownButton
         '
-        Me.CancelButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.CancelButton.ForeColor = System.Drawing.Color.DarkGreen
-        Me.CancelButton.Location = New System.Drawing.Point(255, 303)
-        Me.CancelButton.Name = "Down"
-        Me.CancelButton.Size = New System.Drawing.Size(40, 38)
-        Me.CancelButton.TabIndex = 9
-        Me.CancelButton.Text = "↓"
-        Me.CancelButton.UseVisualStyleBackColor = True
+        Me.DownButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.DownButton.ForeColor = System.Drawing.Color.DarkGreen
+        Me.DownButton.Location = New System.Drawing.Point(255, 303)
+        Me.DownButton.Name = "Down"
+        Me.DownButton.Size = New System.Drawing.Size(40, 38)
+        Me.DownButton.TabIndex = 9
+        Me.DownButton.Text = "↓"
+        Me.DownButton.UseVisualStyleBackColor = True
         '
-        'HelpButton
+        'DeleteButton
         '
-        Me.HelpButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.HelpButton.ForeColor = System.Drawing.Color.Red
-        Me.HelpButton.Location = New System.Drawing.Point(151, 303)
-        Me.HelpButton.Name = "Delete"
-        Me.HelpButton.Size = New System.Drawing.Size(52, 38)
-        Me.HelpButton.TabIndex = 7
-        Me.HelpButton.Text = "削除"
-        Me.HelpButton.UseVisualStyleBackColor = True
+        Me.DeleteButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.DeleteButton.ForeColor = System.Drawing.Color.Red
+        Me.DeleteButton.Location = New System.Drawing.Point(151, 303)
+        Me.DeleteButton.Name = "Delete"
+        Me.DeleteButton.Size = New System.Drawing.Size(52, 38)
+        Me.DeleteButton.TabIndex = 7
+        Me.DeleteButton.Text = "削除"
+        Me.DeleteButton.UseVisualStyleBackColor = True
         '
         'DefaultButton
         '
@@ -1180,26 +1180,26 @@ Partial Class MainForm
         Me.BrowseButton.Text = "情報(&V)"
         Me.BrowseButton.UseVisualStyleBackColor = True
         '
-        'ResetButton
+        'MergeButton
         '
-        Me.ResetButton.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.ResetButton.Location = New System.Drawing.Point(428, 470)
-        Me.ResetButton.Name = "xmlMerge"
-        Me.ResetButton.Size = New System.Drawing.Size(55, 30)
-        Me.ResetButton.TabIndex = 12
-        Me.ResetButton.Text = "統合(&M)"
-        Me.ResetButton.UseVisualStyleBackColor = True
+        Me.MergeButton.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.MergeButton.Location = New System.Drawing.Point(428, 470)
+        Me.MergeButton.Name = "xmlMerge"
+        Me.MergeButton.Size = New System.Drawing.Size(55, 30)
+        Me.MergeButton.TabIndex = 12
+        Me.MergeButton.Text = "統合(&M)"
+        Me.MergeButton.UseVisualStyleBackColor = True
         '
-        'ClearButton
+        'CopyButton
         '
-        Me.ClearButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.ClearButton.ForeColor = System.Drawing.Color.RoyalBlue
-        Me.ClearButton.Location = New System.Drawing.Point(71, 303)
-        Me.ClearButton.Name = "Copy"
-        Me.ClearButton.Size = New System.Drawing.Size(74, 38)
-        Me.ClearButton.TabIndex = 6
-        Me.ClearButton.Text = "コピー作成"
-        Me.ClearButton.UseVisualStyleBackColor = True
+        Me.CopyButton.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CopyButton.ForeColor = System.Drawing.Color.RoyalBlue
+        Me.CopyButton.Location = New System.Drawing.Point(71, 303)
+        Me.CopyButton.Name = "Copy"
+        Me.CopyButton.Size = New System.Drawing.Size(74, 38)
+        Me.CopyButton.TabIndex = 6
+        Me.CopyButton.Text = "コピー作成"
+        Me.CopyButton.UseVisualStyleBackColor = True
         '
         'CloseButton
         '
@@ -1263,14 +1263,14 @@ Partial Class MainForm
         Me.Controls.Add(Me.BrowseButton)
         Me.Controls.Add(Me.PathTextBox)
         Me.Controls.Add(Me.Button10)
-        Me.Controls.Add(Me.ResetButton)
+        Me.Controls.Add(Me.MergeButton)
         Me.Controls.Add(Me.GroupBox04)
-        Me.Controls.Add(Me.ApplyButton)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me.UpButton)
+        Me.Controls.Add(Me.DownButton)
         Me.Controls.Add(Me.DefaultButton)
-        Me.Controls.Add(Me.ClearButton)
+        Me.Controls.Add(Me.CopyButton)
         Me.Controls.Add(Me.CloseButton)
-        Me.Controls.Add(Me.HelpButton)
+        Me.Controls.Add(Me.DeleteButton)
         Me.Controls.Add(Me.NavigationTree)
         Me.Controls.Add(Me.GroupBox02)
         Me.Controls.Add(Me.GroupBox01)

@@ -129,7 +129,7 @@ Partial Public Class MainForm
 
     Private Sub AddKeyStrokeNodes(ByVal node As TreeNode, ByVal strokes() As KeyStroke)
         For i As Integer = 0 To strokes.Length - 1
-            CreateObj_ActionNode(node.Nodes.Add(""), strokes(i), i)
+            SetKeyStrokeNode(node.Nodes.Add(""), strokes(i), i)
         Next
     End Sub
 
@@ -137,7 +137,7 @@ Partial Public Class MainForm
     ''' Sets the text, Tag (the step's index) and colour of a step node, with the texts that
     ''' AddMacroStep gives each kind.
     ''' </summary>
-    Private Sub CreateObj_ActionNode(ByVal node As TreeNode, ByVal stroke As KeyStroke, ByVal index As Integer)
+    Private Sub SetKeyStrokeNode(ByVal node As TreeNode, ByVal stroke As KeyStroke, ByVal index As Integer)
         Select Case stroke.Shortcut
             Case MacroKind.blc_keys
                 node.Text = "マクロキー： " & AppUtilities.ModifierText(stroke.RepeatCount) & AppUtilities.KeyText(stroke.Key)

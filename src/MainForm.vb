@@ -17,30 +17,30 @@ Partial Public Class MainForm
     Private _secondaryEntries(0) As AppEntry
     Private _iconInactive As System.Drawing.Icon
     Private _activeIcon As System.Drawing.Icon
-    Private _firstText As String
-    Private _previousFirstKey As String
+    Private _previousHotkeyKey As String
+    Private _previousPhysicalKey As String
     Private _exportDirectory As String
     Private _defaultSettingsPath As String
-    Private _fifthText As String
+    Private _iniFilePath As String
     Private _hasUnsavedChanges As Boolean = False
-    Private _isWaiting As Boolean
-    Private _isCapturing As Boolean
-    Private _isDirty As Boolean
-    Private _isClosing As Boolean
-    Public PrimaryMode As ModifierKeys = Global.App.Input.ModifierKeys.Win
+    Private _windowSnapEnabled As Boolean
+    Private _windowSpreadEnabled As Boolean
+    Private _numClockEnabled As Boolean
+    Private _suspended As Boolean
+    Public SnapFuncKey As ModifierKeys = Global.App.Input.ModifierKeys.Win
     Public ChangeFuncKey As ModifierKeys = Global.App.Input.ModifierKeys.Alt
     ''' <summary>
     ''' As a Byte this is limited to 0 through 255, and converting a larger number into it throws
     ''' OverflowException under the default overflow checks.
     ''' </summary>
-    Public DefaultAlpha As Byte = 240
+    Public SwitchKeyCode As Byte = 240
     ''' <summary>
     ''' This is also a Byte, limited to 0 through 255.
     ''' </summary>
     Public DisplayMode As Byte = 0
     Private _defaultKeyName As String = "CapsLk"
     Public AutoStart As Boolean
-    Public ShowTips As Boolean
+    Public IsAdmin As Boolean
     ''' <summary>
     ''' This stays Nothing until a client is assigned, so every use has to check it first.
     ''' </summary>

@@ -81,7 +81,7 @@ Public NotInheritable Class TableClockForm
         End If
     End Sub
 
-    Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TableClockForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The form stays invisible until Shown, so it never appears at its designer position.
         Me.Opacity = 0
 
@@ -129,7 +129,7 @@ Public NotInheritable Class TableClockForm
         TickTimer.Enabled = True
     End Sub
 
-    Private Sub Form3_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub TableClockForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         ' Opacity is clamped to 1.0, so this makes the form fully opaque.
         Me.Opacity = 100

@@ -24,7 +24,7 @@ Public Class EditorTests
         Assert.Equal("グローバル設定は変更できません！", Messages.Last())
         Dim exe As String = Path.Combine(Ui.Dir, "tool.exe")
         File.WriteAllText(exe, "")
-        Ui.Run(Sub() Form.SaveButton.PerformClick(), Ui.PickFile(exe))
+        Ui.Run(Sub() Form.AppFileButton.PerformClick(), Ui.PickFile(exe))
         Assert.Equal("tool.exe", OnUi(Function() Form.TextBox01.Text))
     End Sub
 
@@ -122,36 +122,36 @@ Public Class EditorTests
         AddApp("b.exe")
         ' copy a hotkey (after the hotkeys), move it up, and not below a replace key
         Ui.SelectNode(0, 0)
-        Ui.Run(Sub() Form.ClearButton.PerformClick())
+        Ui.Run(Sub() Form.CopyButton.PerformClick())
         Ui.SelectNode(0, 2)
         Ui.Run(Sub()
-                   Form.ApplyButton.PerformClick()
-                   Form.CancelButton.PerformClick()
-                   Form.CancelButton.PerformClick()
+                   Form.UpButton.PerformClick()
+                   Form.DownButton.PerformClick()
+                   Form.DownButton.PerformClick()
                End Sub)
         ' the global entry stays first, others move and copy
         Ui.SelectNode(1)
-        Ui.Run(Sub() Form.ApplyButton.PerformClick())
-        Ui.Run(Sub() Form.CancelButton.PerformClick())
-        Ui.Run(Sub() Form.ClearButton.PerformClick())
+        Ui.Run(Sub() Form.UpButton.PerformClick())
+        Ui.Run(Sub() Form.DownButton.PerformClick())
+        Ui.Run(Sub() Form.CopyButton.PerformClick())
         Assert.Equal(String.Join(vbLf, """*.*"" ： ""グローバル設定""", "  A", "  B", "  A", "  C → D",
                                  """b.exe"" ： """"", """a.exe"" ： """"", """a.exe"" ： """""), TreeText())
 
         ' delete a hotkey, an application, a step (twice); the global entry stays
         Ui.SelectNode(0, 1)
-        Ui.Run(Sub() Form.HelpButton.PerformClick())
+        Ui.Run(Sub() Form.DeleteButton.PerformClick())
         Ui.SelectNode(1)
-        Ui.Run(Sub() Form.HelpButton.PerformClick())
+        Ui.Run(Sub() Form.DeleteButton.PerformClick())
         For i As Integer = 1 To 2
             Ui.SelectNode(0, 0)
             Ui.Run(Sub()
                        Form.RadioButton03.Checked = True
                        Form.Button08.PerformClick()
-                       Form.HelpButton.PerformClick()
+                       Form.DeleteButton.PerformClick()
                    End Sub)
         Next
         Ui.SelectNode(0)
-        Ui.Run(Sub() Form.HelpButton.PerformClick(), Ui.Ok)
+        Ui.Run(Sub() Form.DeleteButton.PerformClick(), Ui.Ok)
         Dim tree As String = String.Join(vbLf, """*.*"" ： ""グローバル設定""", "  A", "  A", "  C → D", """a.exe"" ： """"", """a.exe"" ： """"")
         Assert.Equal(tree, TreeText())
         Ui.Run(Sub() Form.DefaultButton.PerformClick())

@@ -24,7 +24,7 @@ Public Class EngineTests
     Public Sub NumClockShowsOneClockOnNumLock()
         Press("90")
         Assert.Equal(0, Clocks())
-        Ui.Run(Sub() Form.SettingsMenuItem.PerformClick())
+        Ui.Run(Sub() Form.NumClockMenuItem.PerformClick())
         Try
             Press("90")
             Assert.Equal(1, Clocks())
@@ -32,7 +32,7 @@ Public Class EngineTests
             Assert.Equal(1, Clocks())
         Finally
             Ui.Run(Sub()
-                       Form.SettingsMenuItem.PerformClick()
+                       Form.NumClockMenuItem.PerformClick()
                        For Each f As Form In Application.OpenForms.OfType(Of TableClockForm).ToList()
                            f.Close()
                        Next
@@ -111,7 +111,7 @@ Public Class EngineTests
         Assert.Equal("45 down, 45 up", Press("44"))
         ' moved up, the second entry comes first
         Ui.SelectNode(second)
-        Ui.Run(Sub() Form.ApplyButton.PerformClick())
+        Ui.Run(Sub() Form.UpButton.PerformClick())
         Assert.Equal("46 down, 46 up", Press("44"))
     End Sub
 

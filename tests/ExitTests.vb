@@ -8,7 +8,7 @@ Public Class ExitTests
     Public Sub SwitchesAndApplicationsSurviveExit()
         Ui.Start(String.Join(vbLf, "[KeyboardButler]", "WindowSnap=1", "NumClock=1", "SnapFuncKey=4", "SwitchKeyName=F12", "OperationMode=1", ""))
         Assert.Equal({True, False, True, False, False, True, False},
-                     OnUi(Function() {Form.WindowSnapMenuItem.Checked, Form.WindowSpreadMenuItem.Checked, Form.SettingsMenuItem.Checked, Form.SuspendMenuItem.Checked,
+                     OnUi(Function() {Form.WindowSnapMenuItem.Checked, Form.WindowSpreadMenuItem.Checked, Form.NumClockMenuItem.Checked, Form.SuspendMenuItem.Checked,
                                       Form.OperationMode0MenuItem.Checked, Form.OperationMode1MenuItem.Checked, Form.OperationMode2MenuItem.Checked}))
         Assert.Equal({"ウィンドウスナップ(Shift+方向キー)...", "ウィンドウスプレッド(Alt+方向キー)...", "一時停止(&S)(Win+F12キー)..."},
                      OnUi(Function() {Form.WindowSnapMenuItem.Text, Form.WindowSpreadMenuItem.Text, Form.SuspendMenuItem.Text}))

@@ -204,9 +204,9 @@ Public Class FileTests
         AddReplaceKey("D", "E")
         ' only an application node can be merged into
         Ui.SelectNode(2, 0)
-        Ui.Run(Sub() Form.ResetButton.PerformClick())
+        Ui.Run(Sub() Form.MergeButton.PerformClick())
         Ui.SelectNode(2)
-        Ui.Run(Sub() Form.ResetButton.PerformClick(), Ui.PickFile(xml))
+        Ui.Run(Sub() Form.MergeButton.PerformClick(), Ui.PickFile(xml))
         Assert.Equal(String.Join(vbLf,
             """*.*"" ： ""グローバル設定""",
             """a.exe"" ： """"", "  A", "    ウェイト： 10ms", "  A → B",
@@ -228,7 +228,7 @@ Public Class FileTests
         ' no XML: 入力, 統合 and 再読込 show the format message
         Ui.Run(Sub() Form.Button01.PerformClick(), Ui.Choose("追加モード"), Ui.PickFile(broken), Ui.Ok)
         Ui.SelectNode(1)
-        Ui.Run(Sub() Form.ResetButton.PerformClick(), Ui.PickFile(broken), Ui.Ok)
+        Ui.Run(Sub() Form.MergeButton.PerformClick(), Ui.PickFile(broken), Ui.Ok)
         File.Copy(broken, Ui.XmlPath, True)
         Ui.Run(Sub() Form.Button02.PerformClick(), Ui.Ok)
         Assert.Equal(3, Messages.Count)
@@ -237,7 +237,7 @@ Public Class FileTests
         ' without a message; 再表示 shows the settings kept
         Import("追加モード", notNumber)
         Ui.SelectNode(1)
-        Ui.Run(Sub() Form.ResetButton.PerformClick(), Ui.PickFile(empty))
+        Ui.Run(Sub() Form.MergeButton.PerformClick(), Ui.PickFile(empty))
         Ui.Run(Sub() Form.DefaultButton.PerformClick())
         Assert.Equal(tree, TreeText())
         Assert.Equal(3, Messages.Count)
@@ -262,7 +262,7 @@ Public Class FileTests
         Import("全設定上書き", xml)
         ' 統合 reads Application0 by the same rules
         Ui.SelectNode(1)
-        Ui.Run(Sub() Form.ResetButton.PerformClick(), Ui.PickFile(xml))
+        Ui.Run(Sub() Form.MergeButton.PerformClick(), Ui.PickFile(xml))
         Assert.Equal(String.Join(vbLf,
             """*.*"" ： ""グローバル設定""", "  A", "  C → D",
             """a.exe"" ： """"", "  A", "  C → D"), TreeText())

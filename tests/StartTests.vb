@@ -82,7 +82,7 @@ Public Class TrayTests
 
     <Fact>
     Public Sub MenuSwitchesToggleWithTheirCheckMarks()
-        For Each item As ToolStripMenuItem In {Form.WindowSnapMenuItem, Form.WindowSpreadMenuItem, Form.SettingsMenuItem, Form.SuspendMenuItem}
+        For Each item As ToolStripMenuItem In {Form.WindowSnapMenuItem, Form.WindowSpreadMenuItem, Form.NumClockMenuItem, Form.SuspendMenuItem}
             Dim was As Boolean = OnUi(Function() item.Checked)
             Ui.Run(Sub() item.PerformClick())
             Assert.Equal(Not was, OnUi(Function() item.Checked))

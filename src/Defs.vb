@@ -33,18 +33,13 @@ Public Structure KeyStroke
 End Structure
 
 ''' <summary>
-''' Kind of a key-macro step (XML _Mode). 0 is no step and ends a list. The blc_ names and the
-''' names SaveToXml uses stand for the same four values.
+''' Kind of a key-macro step (XML _Mode). 0 is no step and ends a list.
 ''' </summary>
 Public Enum MacroKind As Integer
     blc_keys = 1
     blc_mmove = 2
     blc_mbtn = 3
     blc_wait = 4
-    Keybord = blc_keys
-    Mouse = blc_mmove
-    Express = blc_mbtn
-    Sequence = blc_wait
 End Enum
 
 ''' <summary>

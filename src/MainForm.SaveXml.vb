@@ -100,7 +100,7 @@ Partial Public Class MainForm
                                             elementsub4.SetAttribute("No", ll.ToString)
                                             '<★KM00>タグの下に<★99>要素を挿入
                                             elementsub3.AppendChild(elementsub4)
-                                            ' For every kind except the unmatched Keybord
+                                            ' For every kind except the unmatched key-step
                                             ' contexts, the same seven tags are written, and
                                             ' mouse actions add the wheel amount. Mode
                                             ' holds the MacroKind as a number for the loader to
@@ -108,7 +108,7 @@ Partial Public Class MainForm
                                             ' below, the KeyMacro element still exists with only
                                             ' its No attribute, and ll still advances.
                                             Select Case KM.Shortcut
-                                                Case MacroKind.Mouse 'マウス動作の場合
+                                                Case MacroKind.blc_mmove 'マウス移動の場合
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Mode", CInt(KM.Shortcut).ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Key", CInt(KM.Key).ToString)
                                                     ' The tag names do not follow the property names.
@@ -120,7 +120,7 @@ Partial Public Class MainForm
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_X", KM.Timestamp.ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Y", KM.Flags.ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_MouseAction", CInt(KM.Context).ToString)
-                                                Case MacroKind.Sequence  'シーケンスの場合
+                                                Case MacroKind.blc_wait  'ウェイトの場合
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Mode", CInt(KM.Shortcut).ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Key", CInt(KM.Key).ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_fsMods", KM.RepeatCount.ToString)
@@ -128,7 +128,7 @@ Partial Public Class MainForm
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_X", KM.Timestamp.ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Y", KM.Flags.ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_MouseAction", CInt(KM.Context).ToString)
-                                                Case MacroKind.Keybord  'キーボード入力動作の場合
+                                                Case MacroKind.blc_keys  'キーボード入力動作の場合
                                                     ' Only these five contexts write values for a
                                                     ' keyboard macro.
                                                     Select Case KM.Context
@@ -150,7 +150,7 @@ Partial Public Class MainForm
                                                             SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_MouseAction", CInt(KM.Context).ToString)
                                                         Case Else
                                                     End Select
-                                                Case MacroKind.Express  'エクスプレス動作の場合
+                                                Case MacroKind.blc_mbtn  'マウス操作の場合
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Mode", CInt(KM.Shortcut).ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_Key", CInt(KM.Key).ToString)
                                                     SetValue(elementsub4, "SCK" + ik.ToString + "_KeyMacro" + ll.ToString + "_fsMods", KM.RepeatCount.ToString)

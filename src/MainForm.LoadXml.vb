@@ -35,22 +35,22 @@ Partial Public Class MainForm
     ''' 指定されたINIファイルに設定を上書き出力します。
     ''' </summary>
     ''' <param name="ileName">保存するINIファイルパス</param>
-    Public Sub SaveSettings(ByVal ileName As String)
+    Public Sub SaveSettings(ByVal iniFilePath As String)
 
         ' CInt(True) is -1 in Visual Basic, so Math.Abs turns each flag into 1 and False into 0.
         ' The INI file then holds only 0 or 1 for these switches.
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "WindowSnap", Math.Abs(CInt(_windowSnapEnabled)).ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "WindowChange", Math.Abs(CInt(_windowSpreadEnabled)).ToString, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "WindowSnap", Math.Abs(CInt(_windowSnapEnabled)).ToString, iniFilePath)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "WindowChange", Math.Abs(CInt(_windowSpreadEnabled)).ToString, iniFilePath)
         ' The operation mode is written as its numeric byte value.
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "OperationMode", DisplayMode.ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "NumClock", Math.Abs(CInt(_numClockEnabled)).ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "KbbSwitch", Math.Abs(CInt(_suspended)).ToString, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "OperationMode", DisplayMode.ToString, iniFilePath)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "NumClock", Math.Abs(CInt(_numClockEnabled)).ToString, iniFilePath)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "KbbSwitch", Math.Abs(CInt(_suspended)).ToString, iniFilePath)
         ' Modifier keys are written as their integer flag value. With the values used in
         ' ModifierToText, Ctrl+Shift is written as 6.
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "SnapFuncKey", CInt(SnapFuncKey).ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "ChangeFuncKey", CInt(ChangeFuncKey).ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyCode", SwitchKeyCode.ToString, ileName)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyName", _defaultKeyName, ileName)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "SnapFuncKey", CInt(SnapFuncKey).ToString, iniFilePath)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "ChangeFuncKey", CInt(ChangeFuncKey).ToString, iniFilePath)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyCode", SwitchKeyCode.ToString, iniFilePath)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyName", _defaultKeyName, iniFilePath)
 
     End Sub
 
@@ -58,7 +58,7 @@ Partial Public Class MainForm
     ''' XMLファイルから設定を読み込み、キーアサインリストを更新します。
     ''' </summary>
     ''' <param name="filePath">読み込むXMLファイルパス</param>
-    Private Function LoadSettings(ByVal filePath As String, Optional ByVal gad As Boolean = False) As Boolean
+    Private Function LoadSettings(ByVal filePath As String, Optional ByVal addMode As Boolean = False) As Boolean
 
         Dim rec As ProfileValues
         Dim mac As MacroDraft
@@ -127,15 +127,15 @@ Partial Public Class MainForm
 
                 ' On a normal load the first application in the file is always replaced by the
                 ' global "*.*" entry, so Applications(0) is the global settings whatever the file
-                ' says. A merge (gad True) keeps the first entry as read.
-                If gad = False AndAlso apCnt = 0 Then
+                ' says. A merge (addMode True) keeps the first entry as read.
+                If addMode = False AndAlso apCnt = 0 Then
                     rec.AppName = "グローバル設定"
                     rec.FileName = "*.*"
                     rec.FindMode = False
                 End If
 
                 ' An application with neither a name nor a file name ends the list, and entries
-                ' after it in the file are not read. With gad False this never triggers at the
+                ' after it in the file are not read. With addMode False this never triggers at the
                 ' first entry, because that entry was just forced to the global values.
                 If rec.AppName = "" And rec.FileName = "" Then Exit For
 
@@ -344,9 +344,9 @@ Partial Public Class MainForm
             Return False
 
         End Try
-        ' With gad True the applications read, if any, are added after the current ones; otherwise
+        ' With addMode True the applications read, if any, are added after the current ones; otherwise
         ' the current list is replaced.
-        If gad = True Then
+        If addMode = True Then
             If apCnt > 0 Then AppendApplications(work, Applications)
         Else
             If Not IsNothing(work) Then CopyApplications(work, Applications)

@@ -92,7 +92,7 @@ Partial Public Class MainForm
                 'チャネルを登録 (セキュリティは、チャネルが対応している場合のみ)
                 ChannelServices.RegisterChannel(chC, TypeOf chC Is ISecurableChannel)
                 'リモートオブジェクトの取得
-                _ipcClient = CType(Activator.GetObject(GetType(IpcClient), "ipc://kbbIpcServer/kbbIpcClass"), IpcClient)
+                _ipcClient = CType(Activator.GetObject(GetType(IpcClient), "ipc://" & IpcServerName & "/" & IpcClassName), IpcClient)
                 'クライアント側から呼び出し
                 _ipcClient.CallFromClient()
                 '自分を終了する
@@ -108,7 +108,7 @@ Partial Public Class MainForm
         Else
             Try
                 'IpcServerChannel オブジェクトを生成
-                Dim chS As New IpcServerChannel("kbbIpcServer")
+                Dim chS As New IpcServerChannel(IpcServerName)
                 'チャネルを登録 (セキュリティは、チャネルが対応している場合のみ)
                 ChannelServices.RegisterChannel(chS, TypeOf chS Is ISecurableChannel)
                 'Clientからの接続を制限をなくす
@@ -118,7 +118,7 @@ Partial Public Class MainForm
                 'デリゲート登録
                 AddHandler _ipcClient.Activated, New IpcClient.ActivatedEventHandler(AddressOf OnRemoteActivated)
                 'オブジェクトの設定
-                RemotingServices.Marshal(_ipcClient, "kbbIpcClass", GetType(IpcClient))
+                RemotingServices.Marshal(_ipcClient, IpcClassName, GetType(IpcClient))
             Catch ex As Exception
                 ' If the server channel cannot be registered, this copy exits without any message.
                 Environment.Exit(0)
@@ -351,7 +351,7 @@ Partial Public Class MainForm
         Dim hookStruct As KeyboardHookStruct
         Try
             hookStruct = CType(Marshal.PtrToStructure(lParam, hookStruct.GetType()), KeyboardHookStruct)
-            If hookStruct.Msg = &HA0UL Or hookStruct.Msg = &HA1UL Then
+            If hookStruct.VkCode = &HA0UL Or hookStruct.VkCode = &HA1UL Then
                 'Windowタイトルを取得する
                 Dim title As String = ""
                 Dim cpname As New System.Text.StringBuilder(256)
@@ -411,7 +411,7 @@ Partial Public Class MainForm
         Dim hookStruct As KeyboardHookStruct
         Try
             hookStruct = CType(Marshal.PtrToStructure(lParam, hookStruct.GetType()), KeyboardHookStruct)
-            If hookStruct.Msg = &HA0UL Or hookStruct.Msg = &HA1UL Then
+            If hookStruct.VkCode = &HA0UL Or hookStruct.VkCode = &HA1UL Then
                 My.Forms.MainForm.NumericUpDown01.Value = System.Windows.Forms.Cursor.Position.X
                 My.Forms.MainForm.NumericUpDown02.Value = System.Windows.Forms.Cursor.Position.Y
 

@@ -76,11 +76,11 @@ Public Structure HookWParam
 End Structure
 
 ''' <summary>
-''' KBDLLHOOKSTRUCT. Msg is the virtual-key code.
+''' KBDLLHOOKSTRUCT.
 ''' </summary>
 <StructLayout(LayoutKind.Sequential)>
 Public Structure KeyboardHookStruct
-    Public Msg As UInteger
+    Public VkCode As UInteger
     Public ScanCode As UInteger
     Public Flags As UInteger
     Public Time As UInteger

@@ -650,7 +650,7 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Checking AdditionalKey disables the four individual checkboxes. Their Checked values are
+    ''' Checking CheckBox20 (Always) disables the four modifier checkboxes. Their Checked values are
     ''' left unchanged.
     ''' </summary>
     Private Sub SetReplaceModifiersEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox20.CheckedChanged
@@ -661,7 +661,7 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Same rule for AdditionalKey2 and its four checkboxes.
+    ''' Same rule for SnapEnabledBox (Always) and its four checkboxes.
     ''' </summary>
     Private Sub SetHotkeyModifiersEnabled(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SnapEnabledBox.CheckedChanged
         CheckBox04.Enabled = Not DirectCast(sender, CheckBox).Checked

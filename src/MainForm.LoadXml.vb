@@ -34,7 +34,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' 指定されたINIファイルに設定を上書き出力します。
     ''' </summary>
-    ''' <param name="ileName">保存するINIファイルパス</param>
+    ''' <param name="iniFilePath">保存するINIファイルパス</param>
     Public Sub SaveSettings(ByVal iniFilePath As String)
 
         ' CInt(True) is -1 in Visual Basic, so Math.Abs turns each flag into 1 and False into 0.

@@ -50,7 +50,7 @@ Partial Public Class MainForm
         AppUtilities.WritePrivateProfileString("KeyboardButler", "SnapFuncKey", CInt(SnapFuncKey).ToString, iniFilePath)
         AppUtilities.WritePrivateProfileString("KeyboardButler", "ChangeFuncKey", CInt(ChangeFuncKey).ToString, iniFilePath)
         AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyCode", SwitchKeyCode.ToString, iniFilePath)
-        AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyName", _defaultKeyName, iniFilePath)
+        AppUtilities.WritePrivateProfileString("KeyboardButler", "SwitchKeyName", _switchKeyName, iniFilePath)
 
     End Sub
 

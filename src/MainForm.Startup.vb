@@ -450,9 +450,9 @@ Partial Public Class MainForm
             SwitchKeyCode = &HF0
         End Try
         Try
-            _defaultKeyName = AppUtilities.ReadProfileString("KeyboardButler", "SwitchKeyName", "CapsLk", iniFilePath)
+            _switchKeyName = AppUtilities.ReadProfileString("KeyboardButler", "SwitchKeyName", "CapsLk", iniFilePath)
         Catch ex As Exception
-            _defaultKeyName = "CapsLk"
+            _switchKeyName = "CapsLk"
         End Try
         ' Operation mode 0 is allowed only when running as administrator. The default and the
         ' fallback are 0 for an administrator and 2 otherwise.
@@ -508,7 +508,7 @@ Partial Public Class MainForm
         End If
         WindowSnapMenuItem.Text = "ウィンドウスナップ(" & ModifierToText(SnapFuncKey) & "+方向キー)..."
         WindowSpreadMenuItem.Text = "ウィンドウスプレッド(" & ModifierToText(ChangeFuncKey) & "+方向キー)..."
-        SuspendMenuItem.Text = "一時停止(&S)(Win+" & _defaultKeyName & "キー)..."
+        SuspendMenuItem.Text = "一時停止(&S)(Win+" & _switchKeyName & "キー)..."
         Dim strFileName As String = Assembly.GetExecutingAssembly.Location
         ' The icons are taken from this executable's own icon resources, index 3 for _iconInactive
         ' and index 4 for _activeIcon.

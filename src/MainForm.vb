@@ -38,7 +38,7 @@ Partial Public Class MainForm
     ''' This is also a Byte, limited to 0 through 255.
     ''' </summary>
     Public DisplayMode As Byte = 0
-    Private _defaultKeyName As String = "CapsLk"
+    Private _switchKeyName As String = "CapsLk"
     Public AutoStart As Boolean
     Public IsAdmin As Boolean
     ''' <summary>
